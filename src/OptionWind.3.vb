@@ -1,0 +1,738 @@
+Partial Friend Class OptionWind
+	Inherits System.Windows.Forms.Form
+
+	Private Sub CaseB(ByVal LineNum As Integer, ByVal Ymin As Double, ByVal Ymax As Double)
+		Dim flag As Double
+
+		flag = Nothing
+		If (LineNum = 0) Then flag = Ymin Else flag = Ymax
+		O_Limit(LineNum).NumPoints = 0
+		O_Limit(LineNum).Y(0) = flag
+		O_Limit(LineNum).Yrel(0) = False
+		CopyClass(O_Limit(LineNum), O_Limit(LineNum), False)
+
+	End Sub
+	''' <summary>
+	''' Keeps the point at BlockStart, with its X unchanged and the new Y. The rest of the block is
+	''' cleared to the empty markers.
+	''' </summary>
+	Private Sub CaseC(ByVal LineNum As Integer, ByVal BlockStart As Integer, ByVal BlockEnd As Integer, ByVal Y As Double)
+		Dim i As Integer
+		O_Limit(LineNum).Yrel(BlockStart) = False
+		O_Limit(LineNum).Y(BlockStart) = Y
+		For i = BlockStart + 1 To BlockEnd
+			O_Limit(LineNum).X(i) = -21000
+			O_Limit(LineNum).Y(i) = -999
+			O_Limit(LineNum).Yrel(i) = False
+		Next i
+	End Sub
+	''' <summary>
+	''' The first two points of the block take Ymin and Ymax. The remaining points up to BlockEnd
+	''' are cleared.
+	''' </summary>
+	Private Sub CaseOther(ByVal LineNum As Integer, ByVal BlockStart As Integer, ByVal BlockEnd As Integer, ByVal Ymin As Double, ByVal Ymax As Double)
+		Dim i As Integer
+		O_Limit(LineNum).Yrel(BlockStart) = False
+		O_Limit(LineNum).Yrel(BlockStart + 1) = False
+		O_Limit(LineNum).Y(BlockStart) = Ymin
+		O_Limit(LineNum).Y(BlockStart + 1) = Ymax
+		For i = BlockStart + 2 To BlockEnd
+			O_Limit(LineNum).X(i) = -21000
+			O_Limit(LineNum).Y(i) = -999
+			O_Limit(LineNum).Yrel(i) = False
+		Next i
+	End Sub
+	''' <summary>
+	''' Moves the points that have both a real X and a real Y to the front, keeping their order.
+	''' NumPoints becomes the last used index, not a count: three valid points give 2, and no valid
+	''' points give -1.
+	''' </summary>
+	Private Sub ReCompact(ByVal LineNum As Integer)
+		Dim i, Top As Integer
+		Top = Nothing
+		i = -1
+		Dim TmpLim As New LimitDef(O_Limit(LineNum).NumPoints)
+		TmpLim.Custom = O_Limit(LineNum).Custom
+		TmpLim.Name = O_Limit(LineNum).Name
+		TmpLim.RefX = O_Limit(LineNum).RefX
+		TmpLim.RefY = O_Limit(LineNum).RefY
+		TmpLim.Xrel = O_Limit(LineNum).Xrel
+		For Top = 0 To O_Limit(LineNum).NumPoints
+			' An X of -21000 or a Y of -999 marks an empty point. Real values must stay at or
+			' above -20999 and -998 or they are dropped here.
+			If (O_Limit(LineNum).X(Top) >= -20999 And O_Limit(LineNum).Y(Top) >= -998) Then
+				i = i + 1
+				TmpLim.X(i) = O_Limit(LineNum).X(Top)
+				TmpLim.Y(i) = O_Limit(LineNum).Y(Top)
+				TmpLim.Yrel(i) = O_Limit(LineNum).Yrel(Top)
+			End If
+		Next Top
+		TmpLim.NumPoints = i
+		CopyClass(O_Limit(LineNum), TmpLim, False)
+	End Sub
+
+	''' <summary>
+	''' Reloads the preset for each of the two lines (0 and 1). If loading a preset throws, that
+	''' line is marked Custom instead of failing the dialog.
+	''' </summary>
+	Private Sub LoadCustoms()
+		Dim W1 As Integer
+		W1 = Nothing
+		For W1 = 0 To 1
+			If (O_Limit(W1).Custom = False) Then
+				Try
+					LoadLimit(O_Limit(W1), O_Limit(W1).Name, O_Limit(W1).RefX, O_Limit(W1).RefY, True)
+				Catch TmpErr As Exception
+					O_Limit(W1).Custom = True
+				End Try
+			End If
+		Next W1
+	End Sub
+
+	Private Sub LoadEnValid(ByVal LineNum As Integer)
+		Dim i As Integer
+		i = Nothing
+		' Covers 30 points, which is six pages of five. A point is enabled only if neither its X
+		' nor its Y is the empty marker.
+		For i = 0 To 29
+			LimEnState(LineNum, i) = True 'load enstate array
+			If (O_Limit(LineNum).X(i) < -20999) Then LimEnState(LineNum, i) = False
+			If (O_Limit(LineNum).Y(i) < -998) Then LimEnState(LineNum, i) = False
+		Next i
+	End Sub
+
+	Private Sub Option_LoadLimit() ' 'always loads all points
+
+		If (LimitIndex = 0) Then PickUpper.Checked = True Else PickLower.Checked = True
+		LimitVisCheck.Checked = O_Options.LState(LimitIndex)
+		'load limit preset name
+		If (O_Limit(LimitIndex).Custom = False) Then
+			' FindStringExact returns -1 when the name is not listed, and that clears the
+			' selection. Index 0 stands for a custom line.
+			PredefLimitList.SelectedIndex = PredefLimitList.FindStringExact(O_Limit(LimitIndex).Name)
+			SetCustomWarning(False)
+		Else
+			PredefLimitList.SelectedIndex = 0
+			SetCustomWarning(True)
+		End If
+		If (O_Limit(LimitIndex).RefX < -998) Then
+			RefXBox.Text = ""
+		Else
+			RefXBox.Text = O_Limit(LimitIndex).RefX.ToString("G")
+		End If
+		If (O_Limit(LimitIndex).RefY < -998) Then
+			RefYBox.Text = ""
+		Else
+			RefYBox.Text = O_Limit(LimitIndex).RefY.ToString("G")
+		End If
+		LimitNameBox.Text = O_Limit(LimitIndex).Name
+		Select Case O_Options.MeasClass
+			Case 2
+				YLimRawUnits.Text = "dBm"
+				LimYLabel.Text = "Y (dBm)"
+				Select Case O_Options.Units
+					Case 0, 6, 16
+						YlimDisplayUnits.Visible = False
+					Case 8
+						YlimDisplayUnits.Text = "dBuV"
+						YlimDisplayUnits.Visible = True
+					Case 9
+						YlimDisplayUnits.Text = "dBmV"
+						YlimDisplayUnits.Visible = True
+					Case 10
+						YlimDisplayUnits.Text = "dBV"
+						YlimDisplayUnits.Visible = True
+				End Select
+			Case 1
+				YLimRawUnits.Text = "dB"
+				LimYLabel.Text = "Y (dB)"
+				Select Case O_Options.Units
+					Case 22, 20, 299, 298
+						YlimDisplayUnits.Visible = False
+					Case 21
+						YlimDisplayUnits.Text = "VSWR"
+						YlimDisplayUnits.Visible = True
+					Case 23
+						YlimDisplayUnits.Text = "Rho"
+						YlimDisplayUnits.Visible = True
+					Case 24
+						YlimDisplayUnits.Text = "Match %"
+						YlimDisplayUnits.Visible = True
+					Case 25
+						YlimDisplayUnits.Text = "Reflect %"
+						YlimDisplayUnits.Visible = True
+				End Select
+		End Select
+		' The raw view is selected before the points are filled, so they are first shown
+		' unconverted.
+		YLimRawUnits.Checked = True
+		'check to see if lim is relative to trace
+		Xrel_Box.Checked = O_Limit(LimitIndex).Xrel
+
+		'fill the visual limit editor
+		PrevButton.Enabled = False
+		' Always opens on page 0.
+		NextButton.Enabled = True
+		LimitPage = 0
+		SetDisplayedLimitPoints()
+	End Sub
+
+	Private Sub SetDisplayedLimitPoints()
+		Dim LineNum As Integer
+		Dim i, Lower, Upper As Integer
+		i = Nothing
+		LineNum = Nothing
+		' Page 2 gives points 10 to 14. These show in rows 1 to 5 and are labelled 11 to 15. Row
+		' controls are looked up by name, so they must be named with suffixes 1 to 5.
+		Lower = WhatIndex(LimitPage, 0)
+		Upper = WhatIndex(LimitPage, 4)
+		For i = Lower To Upper
+			LineNum = i + 1 - Lower
+			LimitPointGroupBox.Controls.Item("LabelL" & CStr(LineNum)).Text = CStr(i + 1)
+			If (O_Limit(LimitIndex).X(i) < -20999) Then
+				LimitPointGroupBox.Controls.Item("LimX" & CStr(LineNum)).Text = ""
+				' Writing the display also clears the enable state of any empty point.
+				LimEnState(LimitIndex, i) = False
+			Else
+				LimitPointGroupBox.Controls.Item("LimX" & CStr(LineNum)).Text = O_Limit(LimitIndex).X(i).ToString("G")
+			End If
+			If (O_Limit(LimitIndex).Y(i) < -998) Then
+				LimitPointGroupBox.Controls.Item("LimY" & CStr(LineNum)).Text = ""
+				LimEnState(LimitIndex, i) = False
+			Else
+				If (YLimRawUnits.Checked) Then
+					LimitPointGroupBox.Controls.Item("LimY" & CStr(LineNum)).Text = O_Limit(LimitIndex).Y(i).ToString("G")
+				Else
+					' Stored Y is in RawDataUnits and is converted only for display.
+					LimitPointGroupBox.Controls.Item("LimY" & CStr(LineNum)).Text = U1toU2(O_Limit(LimitIndex).Y(i), O_Options.RawDataUnits, O_Options.Units, 0, 0).ToString("G")
+				End If
+			End If
+			CType(LimitPointGroupBox.Controls.Item("LimEN" & CStr(LineNum)), CheckBox).Checked = LimEnState(LimitIndex, i)
+			CType(LimitPointGroupBox.Controls.Item("Yrel_Box" & CStr(LineNum)), CheckBox).Checked = O_Limit(LimitIndex).Yrel(i)
+		Next i
+	End Sub
+	Private Function WhatIndex(ByVal Page As Integer, ByVal Line As Integer) As Integer
+		WhatIndex = (Page * 5) + Line
+	End Function
+
+	''' <summary>
+	''' Each tab has its own OK and Cancel buttons. Enter and Esc are pointed at the pair on the
+	''' visible tab.
+	''' </summary>
+	Private Sub OptionTabs_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptionTabs.SelectedIndexChanged
+		'move enter key marking to active page
+		Select Case OptionTabs.SelectedIndex
+			Case 0
+				Me.AcceptButton = OK1
+				Me.CancelButton = Cancel1
+			Case 1
+				Me.AcceptButton = OK2
+				Me.CancelButton = Cancel2
+			Case 2
+				Me.AcceptButton = OK3
+				Me.CancelButton = Cancel3
+			Case 3
+				Me.AcceptButton = OK4
+				Me.CancelButton = Cancel4
+			Case 4
+				Me.AcceptButton = OK5
+				Me.CancelButton = Cancel5
+			Case 5
+				Me.AcceptButton = OK6
+				Me.CancelButton = Cancel6
+		End Select
+	End Sub
+
+	Private Sub XautoCheck_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles XautoCheck.Validated
+		O_Options.Xauto = XautoCheck.Checked
+	End Sub
+
+	Private Sub XminvalBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles XminvalBox.Validated
+		Dim TmpRND As Double
+		TmpRND = Nothing
+		Try
+			TmpRND = Double.Parse(XminvalBox.Text, Globalization.NumberStyles.Any)
+			TmpRND = FreqRound(TmpRND)
+			' The Throw sends control to the Catch. That restores the last accepted value, just as
+			' a failed parse does.
+			If (TmpRND < 0) Then
+				MsgBox("Error 3030. Can't enter a negative value!", MsgBoxStyle.Exclamation)
+				Throw New System.Exception("Value must be greater than 0")
+			End If
+			XminvalBox.Text = TmpRND.ToString("G")
+			O_Options.Xmin = TmpRND
+		Catch tmpErr As Exception
+			XminvalBox.Text = O_Options.Xmin.ToString("G")
+		End Try
+	End Sub
+
+	Private Sub XmaxvalBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles XmaxvalBox.Validated
+		Dim TmpRND As Double
+		TmpRND = Nothing
+		Try
+			TmpRND = Double.Parse(XmaxvalBox.Text, Globalization.NumberStyles.Any)
+			TmpRND = FreqRound(TmpRND)
+			If (TmpRND < 0) Then
+				MsgBox("Error 3040. Can't enter a negative value!", MsgBoxStyle.Exclamation)
+				Throw New System.Exception("Value must be greater than 0")
+			End If
+			' A maximum between 0 and 0.01 is raised to 0.01.
+			If (TmpRND < 0.01) Then TmpRND = 0.01
+			XmaxvalBox.Text = TmpRND.ToString("G")
+			O_Options.Xmax = TmpRND
+		Catch tmpErr As Exception
+			XmaxvalBox.Text = O_Options.Xmax.ToString("G")
+		End Try
+	End Sub
+
+	Private Sub YautoCheck_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles YautoCheck.Validated
+		O_Options.Yauto = YautoCheck.Checked
+	End Sub
+
+	Private Sub YminvalBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles YminvalBox.Validated
+		Dim TmpRND As Double
+		TmpRND = Nothing
+		Try
+
+			' Converts from the current units to the same units. A result below -998 is treated as
+			' a failed conversion and the old value is restored.
+			TmpRND = U1toU2(Double.Parse(YminvalBox.Text, Globalization.NumberStyles.Any), O_Options.Units, O_Options.Units, 0, 0)
+			If (TmpRND < -998) Then
+				MsgBox("Error 3050. Unit conversion error!", MsgBoxStyle.OkOnly)
+				Throw New System.Exception("Bad units setting!")
+			End If
+			YminvalBox.Text = TmpRND.ToString("G")
+			O_Options.Ymin = TmpRND
+
+		Catch tmpErr As Exception
+			YminvalBox.Text = O_Options.Ymin.ToString("G")
+		End Try
+
+	End Sub
+
+	Private Sub YmaxvalBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles YmaxvalBox.Validated
+		Dim TmpRND As Double
+		TmpRND = Nothing
+		Try
+
+			TmpRND = U1toU2(Double.Parse(YmaxvalBox.Text, Globalization.NumberStyles.Any), O_Options.Units, O_Options.Units, 0, 0)
+			If TmpRND < -998 Then
+				MsgBox("Error 3060. Unit conversion error!", MsgBoxStyle.OkOnly)
+				Throw New System.Exception("Bad units setting!")
+			End If
+			YmaxvalBox.Text = TmpRND.ToString("G")
+			O_Options.Ymax = TmpRND
+
+		Catch tmpErr As Exception
+			YmaxvalBox.Text = O_Options.Ymax.ToString("G")
+		End Try
+
+	End Sub
+
+	''' <summary>
+	''' Handles both trace lists. ActiveTraceNum is updated before the other list is set, so the
+	''' SelectedIndexChanged raised by that set sees no change and does not recurse. An index
+	''' outside Local_Offsets throws, and the Catch puts both lists and the offset back on the
+	''' current trace.
+	''' </summary>
+	Private Sub ActiveTrace_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles MarkersTraceList.SelectedIndexChanged, ScaleTraceList.SelectedIndexChanged
+		Dim N As Integer ' new trace #
+		N = Nothing
+		Try
+			N = CType(sender, ComboBox).SelectedIndex
+			If (O_Options.ActiveTraceNum <> N) Then
+				OffsetBox.Text = Local_Offsets(N).ToString("G")
+				O_Options.ActiveTraceNum = N
+				ScaleTraceList.SelectedIndex = N
+				MarkersTraceList.SelectedIndex = N
+			End If
+		Catch tmpErr As Exception
+			ScaleTraceList.SelectedIndex = O_Options.ActiveTraceNum
+			MarkersTraceList.SelectedIndex = O_Options.ActiveTraceNum
+			OffsetBox.Text = Local_Offsets(O_Options.ActiveTraceNum).ToString("G")
+		End Try
+
+	End Sub
+
+	Private Sub OffsetBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles OffsetBox.Validated
+		Dim TmpRND As Double
+		TmpRND = Nothing
+		Try
+			TmpRND = Double.Parse(OffsetBox.Text, Globalization.NumberStyles.Any)
+			TmpRND = RoundFloat(TmpRND)
+			' The limit of ±100 is checked after rounding. The offset is stored for the active
+			' trace only.
+			If (Math.Abs(TmpRND) > 100) Then
+				MsgBox("Error 3070. Offsets must be between -100 and +100", MsgBoxStyle.Exclamation)
+				Throw New System.Exception("Value out of range")
+			End If
+			OffsetBox.Text = TmpRND.ToString("G")
+			Local_Offsets(O_Options.ActiveTraceNum) = TmpRND
+		Catch tmpErr As Exception
+			OffsetBox.Text = Local_Offsets(O_Options.ActiveTraceNum).ToString("G")
+		End Try
+	End Sub
+
+	Private Sub PickUnits_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles PickUnit1.CheckedChanged, PickUnit2.CheckedChanged, PickUnit3.CheckedChanged, PickUnit4.CheckedChanged, PickUnit5.CheckedChanged, PickUnit6.CheckedChanged
+		Dim NewUnits As Integer
+		NewUnits = 99
+		Dim NewYmax As Double
+		NewYmax = Nothing
+		Dim NewYmin As Double
+		NewYmin = Nothing
+		Dim TmpMax As Double
+		TmpMax = Nothing
+		Dim i As Integer
+		i = Nothing
+		Dim k As Integer
+		k = Nothing
+		Dim TmpExp As Integer
+		TmpExp = Nothing
+		Dim ctemp As Integer
+		ctemp = WhatIndex(LimitPage, 0)
+		Dim Ylims(4) As String
+		Dim UpperS As String
+		UpperS = Nothing
+		Dim TmpErr As Exception
+		TmpErr = Nothing
+		' CheckedChanged fires for both the button being cleared and the one being set. Loading
+		' also suppresses all of this while the form fills its controls.
+		If (Loading = False) Then
+			If (O_Options.MeasClass = 1) Then 'logmag
+				If (PickUnit1.Checked) Then
+					NewUnits = 22
+				ElseIf (PickUnit2.Checked) Then
+					NewUnits = 21
+				ElseIf (PickUnit3.Checked) Then
+					NewUnits = 23
+				ElseIf (PickUnit4.Checked) Then
+					NewUnits = 24
+				ElseIf (PickUnit5.Checked) Then
+					NewUnits = 25
+				ElseIf (PickUnit6.Checked) Then
+					' Only this unit uses MeasID 3. Choosing any other log-mag unit below sets
+					' MeasID back to 1.
+					NewUnits = 299
+					O_Options.MeasID = 3
+				Else
+					MsgBox("Error 3080", MsgBoxStyle.OkOnly)
+					Loading = True
+					CType(UnitsGroupBox.Controls.Item("PickUnit" & CStr(O_Options.Units + 1)), RadioButton).Checked = True
+					Loading = False
+					Exit Sub
+				End If
+				If ((O_Options.MeasID = 3) And (NewUnits <> 299)) Then
+					O_Options.MeasID = 1
+				End If
+			Else 'powermeter
+				If PickUnit1.Checked Then
+					NewUnits = 0
+				ElseIf PickUnit2.Checked Then
+					NewUnits = 6
+				ElseIf PickUnit3.Checked Then
+					NewUnits = 16
+				ElseIf PickUnit4.Checked Then
+					NewUnits = 8
+				ElseIf PickUnit5.Checked Then
+					NewUnits = 9
+				ElseIf PickUnit6.Checked Then
+					NewUnits = 10
+				Else
+					MsgBox("Error 3090", MsgBoxStyle.OkOnly)
+					Loading = True
+					CType(UnitsGroupBox.Controls.Item("PickUnit" & CStr(O_Options.Units + 1)), RadioButton).Checked = True
+					Loading = False
+					Exit Sub
+				End If
+			End If
+			If O_Options.Units <> NewUnits Then
+				' Every new value is computed into locals first, and O_Options is written only
+				' after the Try. A failed conversion therefore leaves the options as they were.
+				Try
+					'do the actual conversion
+					NewYmax = O_Options.Ymax * 10 ^ (-ScaleB) ' has to scale down before unit conversion, then scale up
+					NewYmax = U1toU2(NewYmax, O_Options.Units, NewUnits, 0, 0)
+					NewYmin = O_Options.Ymin * 10 ^ (-ScaleB) ' has to scale down before unit conversion, then scale up
+					NewYmin = U1toU2(NewYmin, O_Options.Units, NewUnits, 0, 0)
+					If ((NewYmax < -998) Or (NewYmin < -998)) Then MsgBox("Error 3100. Unit conversion error!", MsgBoxStyle.OkOnly)
+					' In the power meter class the new exponent comes from the larger magnitude of
+					' the two bounds. Log-mag units always use exponent 0.
+					If (O_Options.MeasClass = 2) Then
+						TmpMax = Math.Max(Math.Abs(NewYmax), Math.Abs(NewYmin))
+						TmpExp = FindExponent(TmpMax)
+						ScaleB = TmpExp
+						NewYmax = RoundFloat(NewYmax * 10 ^ TmpExp)
+						NewYmin = RoundFloat(NewYmin * 10 ^ TmpExp)
+					Else
+						TmpExp = 0
+						ScaleB = 0
+					End If
+					UpperS = ScaleLabel(O_Options.MeasClass, O_Options.MeasID, NewUnits, TmpExp, TmpExp)
+					' Converts only the five limit rows on the current page, from RawDataUnits to
+					' the new units. Empty points stay blank.
+					If (YLimRawUnits.Checked = False) Then 'convert displayed limits
+						k = 0
+						For i = ctemp To ctemp + 4
+							If (O_Limit(LimitIndex).Y(i) < -998) Then
+								Ylims(k) = ""
+							Else
+								Ylims(k) = U1toU2(O_Limit(LimitIndex).Y(i), O_Options.RawDataUnits, NewUnits, 0, 0).ToString("G")
+							End If
+							k = k + 1
+						Next i
+					End If
+				Catch TmpErr
+					'conversion error
+					MsgBox("Error 3110. Unit conversion failure!", MsgBoxStyle.OkOnly)
+					' Loading stops the handler running again when the old radio button is
+					' rechecked.
+					Loading = True
+					CType(UnitsGroupBox.Controls.Item("PickUnit" & CStr(O_Options.Units + 1)), RadioButton).Checked = True
+					Loading = False
+					Exit Sub
+				End Try
+				'update labels units
+				Yunits.Text = UpperS
+				'update variables
+				O_Options.Units = NewUnits
+				O_Options.Ymax = NewYmax
+				O_Options.Ymin = NewYmin
+				'update text boxes
+				YmaxvalBox.Text = O_Options.Ymax.ToString("G")
+				YminvalBox.Text = O_Options.Ymin.ToString("G")
+				If (YLimRawUnits.Checked = False) Then 'convert displayed limits
+					For i = 0 To 4
+						LimitPointGroupBox.Controls.Item("LimY" & CStr(i + 1)).Text = Ylims(i)
+					Next i
+				End If
+				'special limit handling
+				Select Case NewUnits
+					' These units have no alternative limit display, so the limit view is forced
+					' back to raw units.
+					Case 0, 6, 16 'powermeter units
+						YlimDisplayUnits.Visible = False
+						YLimRawUnits.Checked = True
+						LimYLabel.Text = "Y (dBm)"
+					Case 8 'dbuv
+						YlimDisplayUnits.Visible = True
+						YlimDisplayUnits.Text = "dBuV"
+						If (YLimRawUnits.Checked) Then
+							LimYLabel.Text = "Y (dBm)"
+						Else
+							LimYLabel.Text = "Y (dBuV)"
+						End If
+					Case 9 'dbmv
+						YlimDisplayUnits.Visible = True
+						YlimDisplayUnits.Text = "dBmV"
+						If (YLimRawUnits.Checked) Then
+							LimYLabel.Text = "Y (dBm)"
+						Else
+							LimYLabel.Text = "Y (dBmV)"
+						End If
+					Case 10 'dbv
+						YlimDisplayUnits.Visible = True
+						YlimDisplayUnits.Text = "dBV"
+						If (YLimRawUnits.Checked) Then
+							LimYLabel.Text = "Y (dBm)"
+						Else
+							LimYLabel.Text = "Y (dBV)"
+						End If
+					Case 22, 20, 299, 298 'logmag units
+						YlimDisplayUnits.Visible = False
+						YLimRawUnits.Checked = True
+						LimYLabel.Text = "Y (dB)"
+					Case 21 'vswr
+						YlimDisplayUnits.Visible = True
+						YlimDisplayUnits.Text = "VSWR"
+						If (YLimRawUnits.Checked) Then
+							LimYLabel.Text = "Y (dB)"
+						Else
+							LimYLabel.Text = "Y (VSWR)"
+						End If
+					Case 23 'rho
+						YlimDisplayUnits.Visible = True
+						YlimDisplayUnits.Text = "Rho"
+						If (YLimRawUnits.Checked) Then
+							LimYLabel.Text = "Y (dB)"
+						Else
+							LimYLabel.Text = "Y (Rho)"
+						End If
+					Case 24 'match %
+						YlimDisplayUnits.Visible = True
+						YlimDisplayUnits.Text = "Match %"
+						If (YLimRawUnits.Checked) Then
+							LimYLabel.Text = "Y (dB)"
+						Else
+							LimYLabel.Text = "Y (%)"
+						End If
+					Case 25 'reflect %
+						YlimDisplayUnits.Visible = True
+						YlimDisplayUnits.Text = "Reflect %"
+						If (YLimRawUnits.Checked) Then
+							LimYLabel.Text = "Y (dB)"
+						Else
+							LimYLabel.Text = "Y (%)"
+						End If
+				End Select
+			End If
+		End If
+	End Sub
+
+	Private Sub TextSizeBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles TextSizeBox.Validated
+		O_Options.FontSize = TextSizeBox.SelectedIndex
+	End Sub
+
+	Private Sub GridBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles GridBox.Validated
+		O_Options.GridLines = GridBox.SelectedIndex
+		' The grid setting goes both to the options and straight to MainForm.
+		My.Forms.MainForm.G_GridLines = GridBox.SelectedIndex
+	End Sub
+
+	Private Sub MarkPointCheck_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles MarkPointCheck.Validated
+		O_Options.MarkDatapoints = MarkPointCheck.Checked
+	End Sub
+
+	Private Sub FreqVal(ByVal W1 As Integer)
+		Dim FreqBox As TextBox
+		Dim TmpVal As Double
+		TmpVal = Nothing
+		FreqBox = CType(MarkerGroupBox.Controls.Item("FreqBoxM" & CStr(W1)), TextBox)
+		Dim Vis As CheckBox
+		Vis = CType(MarkerGroupBox.Controls.Item("VisCheckM" & CStr(W1)), CheckBox)
+
+		' An empty box sets the marker frequency to 0 and hides the marker.
+		If (FreqBox.Text = "") Then 'empty, so disable it
+			O_Options.MFreq(W1 - 1) = 0
+			FreqBox.Text = "0"
+			Vis.Checked = False
+		Else
+			Try
+				TmpVal = Double.Parse(FreqBox.Text, Globalization.NumberStyles.Any)
+				TmpVal = FreqRound(TmpVal)
+				If TmpVal < 0 Then
+					Throw New System.Exception("Value must be greater than 0!")
+				ElseIf (TmpVal < 0.000001) And (O_Options.Xmin > 0.000001) Then
+					O_Options.MFreq(W1 - 1) = 0
+					FreqBox.Text = "0"
+					Vis.Checked = False
+				Else
+					FreqBox.Text = TmpVal.ToString("G")
+					O_Options.MFreq(W1 - 1) = TmpVal
+					' Setting Checked raises the matching VisCheckM CheckedChanged handler when
+					' its state changes.
+					Vis.Checked = True
+				End If
+			Catch tmpErr As Exception
+				FreqBox.Text = O_Options.MFreq(W1 - 1).ToString("G")
+			End Try
+		End If
+
+
+	End Sub
+
+	Private Sub FreqBoxM1_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles FreqBoxM1.Validated
+		' Modified limits this to edits made by the user. Clearing it means leaving the box again
+		' without editing does nothing.
+		If (FreqBoxM1.Modified) Then
+			FreqVal(1)
+			FreqBoxM1.Modified = False
+		End If
+	End Sub
+
+	Private Sub FreqBoxM2_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles FreqBoxM2.Validated
+		If (FreqBoxM2.Modified) Then
+			FreqVal(2)
+			FreqBoxM2.Modified = False
+		End If
+	End Sub
+
+	Private Sub FreqBoxM3_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles FreqBoxM3.Validated
+		If (FreqBoxM3.Modified) Then
+			FreqVal(3)
+			FreqBoxM3.Modified = False
+		End If
+	End Sub
+
+	Private Sub FreqBoxM4_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles FreqBoxM4.Validated
+		If (FreqBoxM4.Modified) Then
+			FreqVal(4)
+			FreqBoxM4.Modified = False
+		End If
+	End Sub
+
+	Private Sub FreqBoxM5_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles FreqBoxM5.Validated
+		If (FreqBoxM5.Modified) Then
+			FreqVal(5)
+			FreqBoxM5.Modified = False
+		End If
+	End Sub
+
+	Private Sub FreqBoxM6_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles FreqBoxM6.Validated
+		If (FreqBoxM6.Modified) Then
+			FreqVal(6)
+			FreqBoxM6.Modified = False
+		End If
+	End Sub
+
+	''' <summary>
+	''' Checking a marker with a negative frequency moves it to Xmin. Unchecking it clears its own
+	''' delta. It also clears the delta of any marker whose delta list points at this one, where
+	''' index W1 is this marker and 0 is none.
+	''' </summary>
+	Private Sub VisVal(ByVal W1 As Integer, ByVal State As Boolean)
+		Dim FreqBox As TextBox
+		Dim DeltaBox As ComboBox
+		Dim W2 As Integer
+		W2 = Nothing
+		DeltaBox = CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & CStr(W1)), ComboBox)
+		FreqBox = CType(MarkerGroupBox.Controls.Item("FreqBoxM" & CStr(W1)), TextBox)
+		Dim Val As Double
+		Val = Double.Parse(FreqBox.Text, Globalization.NumberStyles.Any)
+
+		If State Then
+			If (Val < 0) Then 'if checked and value <0
+				FreqBox.Text = O_Options.Xmin.ToString("G")
+				O_Options.MFreq(W1 - 1) = O_Options.Xmin
+			Else
+				O_Options.MFreq(W1 - 1) = Val
+			End If
+		Else
+			DeltaBox.SelectedIndex = 0
+			O_Options.MDelta(W1 - 1) = 0
+			' W2 runs over all six delta lists, DeltaBoxM1 to DeltaBoxM6.
+			For W2 = 0 To 5
+				DeltaBox = CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & CStr(W2 + 1)), ComboBox)
+				If DeltaBox.SelectedIndex = W1 Then
+					DeltaBox.SelectedIndex = 0
+					O_Options.MDelta(W2) = 0
+				End If
+			Next
+		End If
+	End Sub
+
+	Private Sub VisCheckM1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VisCheckM1.CheckedChanged
+		O_Options.MState(0) = VisCheckM1.Checked
+		VisVal(1, VisCheckM1.Checked)
+	End Sub
+
+	Private Sub VisCheckM2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VisCheckM2.CheckedChanged
+		O_Options.MState(1) = VisCheckM2.Checked
+		VisVal(2, VisCheckM2.Checked)
+	End Sub
+
+	Private Sub VisCheckM3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VisCheckM3.CheckedChanged
+		O_Options.MState(2) = VisCheckM3.Checked
+		VisVal(3, VisCheckM3.Checked)
+	End Sub
+
+	Private Sub VisCheckM4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VisCheckM4.CheckedChanged
+		O_Options.MState(3) = VisCheckM4.Checked
+		VisVal(4, VisCheckM4.Checked)
+	End Sub
+
+	Private Sub VisCheckM5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VisCheckM5.CheckedChanged
+		O_Options.MState(4) = VisCheckM5.Checked
+		VisVal(5, VisCheckM5.Checked)
+	End Sub
+
+End Class
