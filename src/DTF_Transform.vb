@@ -314,3 +314,11 @@ Class DTF_Transform
         Next
     End Sub
 End Class
+
+''' <summary>
+''' The units of Convert that the transform passes through: linear reflection (Rho) and return loss in dB.
+''' </summary>
+Enum DTF_ImpConvert
+    VEXT_FREE = 23
+    dBV_ms = 22
+End Enum

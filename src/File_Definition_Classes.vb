@@ -412,3 +412,12 @@ Class SHtoPCClass
     Friend Delete As Boolean = False
     Friend SubDirStyle As Integer = 0			' 0 No Subfiles will be saved. 1 Subfiles will be made for each Freq Band. 2 Subfiles will be made for each frequency channel
 End Class
+
+''' <summary>
+''' Values of SHtoPCClass.SubDirStyle.
+''' </summary>
+Enum SubDirEnum
+    None = 0
+    ByDate = 1
+    ByName = 2
+End Enum

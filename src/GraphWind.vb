@@ -698,7 +698,7 @@ Friend Class GraphWind
     ''' range and converted Y data it leaves behind. DoSmith copies labels that PlotsAndLabels has
     ''' just set.
     ''' </summary>
-    Private Sub UserSettings(ByVal L_Options As GraphOptions)
+    Friend Sub UserSettings(ByVal L_Options As GraphOptions)
         'The following subs should be called in the following order
         'SetUnitsAndScale
         SetUnitsAndScale(L_Options)

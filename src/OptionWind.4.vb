@@ -1,8 +1,6 @@
 Partial Class OptionWind
     Inherits System.Windows.Forms.Form
 
-    Friend Property O_Options As GraphOptions
-
 
 #Region "========= Graph Options in Lower Right Group ======"
 
