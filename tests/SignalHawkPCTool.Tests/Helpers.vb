@@ -1,0 +1,89 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The program's own main window, shown once, and ways to answer the message boxes and dialogs it opens.
+''' </summary>
+Module Helpers
+
+    Friend Function Main() As MainForm
+        Dim Form As MainForm = Global.SignalHawkPCTool.My.MyProject.Forms.MainForm
+        If Not Form.Visible Then Form.Show()
+        For Each Child As Form In Form.MdiChildren
+            Child.Dispose()
+        Next
+        Form.CancelCursors()
+        Application.DoEvents()
+        Return Form
+    End Function
+
+    ''' <summary>A spectrum trace of Points + 1 samples from 100 to 200 MHz: a -40 dBm peak at 150 MHz on -80 dBm.</summary>
+    Friend Function Spectrum(Optional ByVal Points As Integer = 100, Optional ByVal Name As String = "Trace A") As SingleTrace
+        Dim T As New SingleTrace With {.Points = Points, .StartFreq = 100, .StopFreq = 200, .TraceName = Name}
+        For j As Integer = 0 To Points
+            T.Yvalue(j) = If(j = Points \ 2, -40, -80 + (j Mod 5))
+        Next
+        Return T
+    End Function
+
+    Friend Function SpectrumOptions(Optional ByVal Points As Integer = 100) As GraphOptions
+        Return New GraphOptions With {.GraphPoints = Points, .Xauto = True, .Yauto = True, .FileName = IO.Path.Combine(IO.Path.GetTempPath(), "spectrum.shm"), .Title = "Spectrum"}
+    End Function
+
+    ''' <summary>A graph window of the main window, made as File > Open makes it.</summary>
+    Friend Function Graph(ByVal Traces() As SingleTrace, ByVal Options As GraphOptions) As GraphWind
+        Dim G As New GraphWind
+        G.MdiParent = Main()
+        G.CreateGraph(Traces, Options)
+        G.Activate()
+        Application.DoEvents()
+        Return G
+    End Function
+
+    ''' <summary>Runs Action, and while it waits, hands the first form of type T that opens to Answer (which may close it).</summary>
+    Friend Sub WhenShown(Of T As Form)(ByVal Answer As Action(Of T), ByVal Action As Action)
+        Dim Timer As New Timer With {.Interval = 100}
+        AddHandler Timer.Tick, Sub()
+                                   For Each Open As Form In Application.OpenForms
+                                       If TypeOf Open Is T AndAlso Open.Visible Then
+                                           Timer.Stop()
+                                           Answer(CType(Open, T))
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        Timer.Start()
+        Try
+            Action()
+        Finally
+            Timer.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>Runs Action and closes the message boxes it shows; returns their texts.</summary>
+    Friend Function MessagesOf(ByVal Action As Action) As List(Of String)
+        Dim Texts As New List(Of String)
+        Dim Timer As New Timer With {.Interval = 100}
+        AddHandler Timer.Tick, Sub()
+                                   For Each Open As Form In Application.OpenForms
+                                       If Open.GetType.Name = "MessageBoxForm" Then
+                                           Texts.Add(String.Join(" ", Open.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & Open.Text)
+                                           Open.Close()
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        Timer.Start()
+        Try
+            Action()
+        Finally
+            Timer.Stop()
+        End Try
+        Return Texts
+    End Function
+
+    Friend Function TempFolder() As String
+        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "shpc" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(Folder)
+        Return Folder
+    End Function
+End Module
