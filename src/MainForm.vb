@@ -267,8 +267,9 @@ Partial Class MainForm
         Holder.Append(FileHeader & vbCrLf & "Rev=" & _ToStr(Rev) & vbCrLf & "Csum=" & Options.Csum & vbCrLf).Append(Body.ToString)
     End Sub
 
-    Private Shared Function Fields(ByVal Item As Object) As Reflection.FieldInfo()
-        Return Item.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)
+    ''' <summary>The fields a file holds: all but the checksum, which stands in the header.</summary>
+    Private Shared Function Fields(ByVal Item As Object) As IEnumerable(Of Reflection.FieldInfo)
+        Return Item.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Where(Function(f) f.Name <> "Csum")
     End Function
 
     Private Sub WriteFields(ByVal Prefix As String, ByVal Item As Object, ByVal Body As System.Text.StringBuilder)
@@ -309,7 +310,7 @@ Partial Class MainForm
             Dim L As Long = CDate(Value).Ticks
             Return _ToStr(L)
         End If
-        Return CStr(Value).Replace("%", "%25").Replace(vbTab, "%09").Replace(vbCr, "%0D").Replace(vbLf, "%0A")
+        Return If(CStr(Value), "").Replace("%", "%25").Replace(vbTab, "%09").Replace(vbCr, "%0D").Replace(vbLf, "%0A")
     End Function
 
     ''' <summary>Reads a trace file; throws when it is not one, its revision is unknown, its checksum fails or it is cut short.</summary>
@@ -384,12 +385,15 @@ Partial Class MainForm
         Return Uri.UnescapeDataString(Text)
     End Function
 
-    ''' <summary>Each trace's name, then one line per point: X and Y as plotted, in the graph's current units.</summary>
     Private Sub ExportTextToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportTextToolStripMenuItem.Click
         Dim Graph As GraphWind = ActiveGraph()
         If Graph Is Nothing Then Exit Sub
         Dim Dialog As New SaveFileDialog With {.Filter = "Text files (*.txt)|*.txt", .InitialDirectory = StartTraceDir, .FileName = IO.Path.GetFileNameWithoutExtension(Graph.G_Options.FileName) & ".txt"}
-        If Dialog.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        If Dialog.ShowDialog(Me) = DialogResult.OK Then ExportText(Graph, Dialog.FileName)
+    End Sub
+
+    ''' <summary>Each trace's name, then one line per point: X and Y as plotted, in the graph's current units.</summary>
+    Friend Sub ExportText(ByVal Graph As GraphWind, ByVal FileName As String)
         Dim Out As New System.Text.StringBuilder
         For i As Integer = 0 To Graph.G_Options.NumTraces
             Out.Append(Graph(i).TraceName & vbCrLf & Graph.Pesgo1.PeString.XAxisLabel & vbTab & Graph.Pesgo1.PeString.YAxisLabel & vbCrLf)
@@ -397,30 +401,34 @@ Partial Class MainForm
                 Out.Append(Graph.Pesgo1.PeData.Xii(i, j) & vbTab & Graph.Pesgo1.PeData.Yii(i, j) & vbCrLf)
             Next
         Next
-        IO.File.WriteAllText(Dialog.FileName, Out.ToString)
+        IO.File.WriteAllText(FileName, Out.ToString)
     End Sub
 
     ''' <summary>The active chart's picture to the clipboard, or to a .wmf, .bmp, .jpg or .png file, as ExportDialog returns.</summary>
     Private Sub ExportGraphicToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ExportGraphicToolStripMenuItem.Click
         Dim Graph As GraphWind = ActiveGraph()
         Dim Dialog As New ExportDialog
-        If Graph Is Nothing OrElse Dialog.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        If Graph IsNot Nothing AndAlso Dialog.ShowDialog(Me) = DialogResult.OK Then ExportGraphic(Graph, Dialog.Where, Dialog.Format, Dialog.Filename)
+    End Sub
+
+    ''' <summary>Where 0: clipboard; 1: file, Format 0 wmf, 1 bmp, 2 jpg, 3 png.</summary>
+    Friend Sub ExportGraphic(ByVal Graph As GraphWind, ByVal Where As Integer, ByVal Format As Integer, ByVal FileName As String)
         Dim Chart As Control = If(Graph.G_Options.SmithMode, CType(Graph.Pepso1, Control), Graph.Pesgo1)
         Try
             Using Picture As New Bitmap(Chart.Width, Chart.Height)
                 Chart.DrawToBitmap(Picture, New Rectangle(0, 0, Chart.Width, Chart.Height))
-                If Dialog.Where = 0 Then
+                If Where = 0 Then
                     Clipboard.SetImage(Picture)
-                ElseIf Dialog.Format = 1 Then
-                    Picture.Save(Dialog.Filename, Imaging.ImageFormat.Bmp)
-                ElseIf Dialog.Format = 2 Then
-                    Picture.Save(Dialog.Filename, Imaging.ImageFormat.Jpeg)
-                ElseIf Dialog.Format = 3 Then
-                    Picture.Save(Dialog.Filename, Imaging.ImageFormat.Png)
+                ElseIf Format = 1 Then
+                    Picture.Save(FileName, Imaging.ImageFormat.Bmp)
+                ElseIf Format = 2 Then
+                    Picture.Save(FileName, Imaging.ImageFormat.Jpeg)
+                ElseIf Format = 3 Then
+                    Picture.Save(FileName, Imaging.ImageFormat.Png)
                 Else
                     Using Screen As Graphics = Chart.CreateGraphics()
                         Dim Hdc As IntPtr = Screen.GetHdc()
-                        Using Meta As New Imaging.Metafile(Dialog.Filename, Hdc), Drawing As Graphics = Graphics.FromImage(Meta)
+                        Using Meta As New Imaging.Metafile(FileName, Hdc), Drawing As Graphics = Graphics.FromImage(Meta)
                             Screen.ReleaseHdc(Hdc)
                             Drawing.DrawImage(Picture, 0, 0)
                         End Using

@@ -87,3 +87,39 @@ Module Helpers
         Return Folder
     End Function
 End Module
+
+Module Answers
+    ''' <summary>Runs Action and answers each message box it shows by clicking the button named Button.</summary>
+    Friend Function Answering(ByVal Button As String, ByVal Action As Action) As Integer
+        Dim Count As Integer = 0
+        Dim Timer As New Timer With {.Interval = 100}
+        AddHandler Timer.Tick, Sub()
+                                   For Each Open As Form In Application.OpenForms
+                                       If Open.GetType.Name = "MessageBoxForm" Then
+                                           For Each B As Button In Open.Controls.OfType(Of Button)()
+                                               If B.Text.Replace("&", "") = Button Then
+                                                   Count += 1
+                                                   B.PerformClick()
+                                                   Exit Sub
+                                               End If
+                                           Next
+                                       End If
+                                   Next
+                               End Sub
+        Timer.Start()
+        Try
+            Action()
+        Finally
+            Timer.Stop()
+        End Try
+        Return Count
+    End Function
+End Module
+
+Module OptionsExtension
+    <Runtime.CompilerServices.Extension>
+    Friend Function [With](ByVal O As GraphOptions, ByVal Change As Action(Of GraphOptions)) As GraphOptions
+        Change(O)
+        Return O
+    End Function
+End Module
