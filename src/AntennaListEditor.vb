@@ -129,9 +129,9 @@ Public Class AntennaListEditor
             Inhibit = True
             Me.TextBox1.Text = CurrentAntennaName
             Me.TextBox2.Text = Me.DataGridView1.Item(1, i).Value
-            Me.TextBox3.Text = CurrentAntennaStart
-            Me.TextBox4.Text = CurrentAntennaEnd
-            Me.TextBox5.Text = CurrentAntennaGain
+            Me.TextBox3.Text = Me.DataGridView1.Item(2, i).Value
+            Me.TextBox4.Text = CurrentAntennaStart
+            Me.TextBox5.Text = CurrentAntennaEnd
             Me.TextBox6.Text = Me.DataGridView1.Item(5, i).Value
             Me.TextBox7.Text = Me.DataGridView1.Item(6, i).Value
             Me.TextBox8.Text = Me.DataGridView1.Item(7, i).Value

@@ -442,4 +442,98 @@ Partial Class MainForm
 
 #End Region
 
+#Region " Signal Hawk "
+
+    Private Sub GetFiles_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles GetTracesToolStripMenuItem.Click, GetPicturesToolStripMenuItem.Click
+        GetFromSH(If(sender Is GetTracesToolStripMenuItem, "Trace", "Picture"))
+    End Sub
+
+    ''' <summary>
+    ''' Lists the device's traces or pictures in SHtoPC, copies the chosen ones to the PC (to a
+    ''' temporary folder when they are only shown) and shows them when asked.
+    ''' </summary>
+    Friend Sub GetFromSH(ByVal FileType As String)
+        Dim Link As New ActiveSyncDialog
+        Try
+            If Not Link.OpenSH() Then Exit Sub
+            Dim Paths() As String = If(FileType = "Trace", {GlobalConst.TracesPath, GlobalConst.ExternalTracesPath}, {GlobalConst.PicturesPath, GlobalConst.ExternalPicturesPath})
+            Dim Chooser As New SHtoPC
+            Dim Boxes() As ListBox = {Chooser.SHMemoryBox, Chooser.SHExternalBox}
+            For i As Integer = 0 To 1
+                For Each Info As OpenNETCF.Desktop.Communication.FileInformation In Link.GetSHFileList(Paths(i) & "\*")
+                    If (Info.FileAttributes And GlobalConst._Dir) = 0 Then Boxes(i).Items.Add(Info.FileName)
+                Next
+            Next
+            Chooser.SetFilesType(FileType)
+            If Chooser.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            Dim Settings As SHtoPCClass = Chooser.SHtoPC_Settings
+            Dim Folder As String = If(Settings.SaveToFile, Settings.PCDirectory, IO.Path.Combine(IO.Path.GetTempPath(), "SignalHawk"))
+            Dim Names()() As String = {Settings.MemoryFileNames, Settings.ExternalFileNames}
+            Dim Counts() As Integer = {Settings.MemoryCount, Settings.ExternalCount}
+            Dim Copied As New List(Of String)
+            For i As Integer = 0 To 1
+                If Counts(i) = 0 Then Continue For
+                Dim FullPaths() As String = Nothing
+                Link.TransferManyFromSH(Paths(i), Folder, Names(i), If(Settings.SaveToFile, Settings.SubDirStyle, 0), Settings.SaveToFile AndAlso Settings.Delete, FullPaths, Counts(i), Not Settings.SaveToFile)
+                Copied.AddRange(FullPaths)
+            Next
+            If Settings.SaveToFile Then NowFileDir = Folder
+            If Not Settings.DisplayInPCTool Then Exit Sub
+            For Each Name As String In Copied
+                If FileType = "Trace" Then
+                    OpenOne(Name)
+                Else
+                    Dim Viewer As New Form With {.Text = IO.Path.GetFileName(Name), .Owner = Me, .ClientSize = New Size(480, 360)}
+                    Viewer.Controls.Add(New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom, .Image = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(Name)))})
+                    Viewer.Show()
+                End If
+            Next
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        Finally
+            Link.Close()
+        End Try
+    End Sub
+
+    Private Sub SendFolderToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SendFolderToolStripMenuItem.Click
+        Dim Chooser As New FolderBrowserDialog With {.Description = "Folder to send to the Signal Hawk"}
+        If Chooser.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        Dim Target As String = InputBox("Folder on the Signal Hawk, under " & GlobalConst.SystemPath & ":", "Send Folder to Signal Hawk", IO.Path.GetFileName(Chooser.SelectedPath))
+        If Target <> "" Then SendToSH(Chooser.SelectedPath, GlobalConst.SystemPath & "\" & Target)
+    End Sub
+
+    ''' <summary>Copies a PC folder, with its sub-folders, to a folder of the device.</summary>
+    Friend Sub SendToSH(ByVal PCFolder As String, ByVal SHFolder As String)
+        Dim Link As New ActiveSyncDialog
+        Try
+            If Link.OpenSH() Then Link.DirToSH(SHFolder, PCFolder)
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        Finally
+            Link.Close()
+        End Try
+    End Sub
+
+    Private Sub UpgradeToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UpgradeToolStripMenuItem.Click
+        Dim Chooser As New FolderBrowserDialog With {.Description = "Folder holding the new Signal Hawk software"}
+        If Chooser.ShowDialog(Me) = DialogResult.OK Then UpgradeSH(Chooser.SelectedPath)
+    End Sub
+
+    ''' <summary>Clears the device's old software, copies the new one to SystemPath and starts it.</summary>
+    Friend Sub UpgradeSH(ByVal PCFolder As String)
+        Dim Link As New ActiveSyncDialog
+        Try
+            If Not Link.OpenSH() Then Exit Sub
+            Link.CleanupSH()
+            Link.DirToSH(GlobalConst.SystemPath, PCFolder)
+            Link.RunExeOnSH(GlobalConst.SystemPath & "\SignalHawk.exe")
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        Finally
+            Link.Close()
+        End Try
+    End Sub
+
+#End Region
+
 End Class
