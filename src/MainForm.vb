@@ -14,7 +14,7 @@ Partial Class MainForm
     Friend MyPCToolDir As String = "\SignalHawk PCTool"
     Friend MyDocumentsDir As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
     ''' <summary>The "My Lists" folder ships beside the program, under MyPCToolDir.</summary>
-    Friend ProgramDataDir As String = Application.StartupPath
+    Friend ProgramDataDir As String = My.Application.Info.DirectoryPath
     Friend StartTraceDir As String = ""
     Friend NowFileDir As String = ""
     Private TraceClip As SingleTrace = Nothing

@@ -1,4 +1,5 @@
 Public Class FileTests
+    Inherits UiTest
 
     Private Function MarkedSpectrum(ByVal FileName As String) As GraphWind
         Dim T As SingleTrace = Spectrum()
@@ -40,6 +41,7 @@ Public Class FileTests
         Dim Name As String = IO.Path.Combine(TempFolder(), "a.shf")
         Main.SaveOne(Name, MarkedSpectrum(Name), GlobalConst.Const_LatestFormatRev)
         Dim Good As String = IO.File.ReadAllText(Name)
+        Dim Windows As Integer = Main.MdiChildren.Length
         Dim Cases() As String = {Good.Replace("Trace A", "Trace B"), Good.Replace("Rev=0005", "Rev=0009"), Good.Substring(0, Good.Length - 2000)}
         For Each Bad As String In Cases
             IO.File.WriteAllText(Name, Bad)
@@ -48,14 +50,16 @@ Public Class FileTests
             Assert.Null(Opened)
             Assert.Single(Shown)
         Next
-        Assert.Empty(Main.MdiChildren.Where(Function(f) f.Text = "a.shf"))
+        Assert.Equal(Windows, Main.MdiChildren.Length)
     End Sub
 
     <Fact>
     Public Sub FilesNamedAtStartOpenAsGraphs()
         Dim Folder As String = TempFolder()
         For Each N As String In {"x.shm", "y.shm"}
-            Main.SaveOne(IO.Path.Combine(Folder, N), MarkedSpectrum(N), GlobalConst.Const_LatestFormatRev)
+            Dim Saved As GraphWind = MarkedSpectrum(N)
+            Main.SaveOne(IO.Path.Combine(Folder, N), Saved, GlobalConst.Const_LatestFormatRev)
+            Saved.Dispose()
         Next
         Dim Form As MainForm = Main()
         Global.SignalHawkPCTool.My.MyProject.Application.StartFile = IO.Path.Combine(Folder, "x.shm") & " " & IO.Path.Combine(Folder, "y.shm") & " "

@@ -1,5 +1,16 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
+''' <summary>Each test starts with the main window shown, no graph open and the select tool.</summary>
+Public MustInherit Class UiTest
+    Protected Sub New()
+        For Each Child As Form In Main.MdiChildren
+            Answering("No", Sub() Child.Close())
+        Next
+        Main.CancelCursors()
+        Application.DoEvents()
+    End Sub
+End Class
+
 ''' <summary>
 ''' The program's own main window, shown once, and ways to answer the message boxes and dialogs it opens.
 ''' </summary>
@@ -8,11 +19,6 @@ Module Helpers
     Friend Function Main() As MainForm
         Dim Form As MainForm = Global.SignalHawkPCTool.My.MyProject.Forms.MainForm
         If Not Form.Visible Then Form.Show()
-        For Each Child As Form In Form.MdiChildren
-            Child.Dispose()
-        Next
-        Form.CancelCursors()
-        Application.DoEvents()
         Return Form
     End Function
 
@@ -121,5 +127,31 @@ Module OptionsExtension
     Friend Function [With](ByVal O As GraphOptions, ByVal Change As Action(Of GraphOptions)) As GraphOptions
         Change(O)
         Return O
+    End Function
+End Module
+
+Module Mouse
+    ''' <summary>Moves the pointer over the chart pixel that shows graph point (X, Y) and clicks there.</summary>
+    Friend Sub ClickAt(ByVal G As GraphWind, ByVal X As Double, ByVal Y As Double)
+        Dim Px, Py As Integer
+        G.Pesgo1.PeFunction.ConvPixelToGraph(0, Px, Py, X, Y, False, False, True)
+        Cursor.Position = G.Pesgo1.PointToScreen(New Point(Px, Py))
+        Application.DoEvents()
+        Raise(G.Pesgo1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, Px, Py, 0))
+    End Sub
+
+    Friend Sub Raise(ByVal Target As Control, ByVal Method As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(Method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {e})
+    End Sub
+
+    ''' <summary>A one-port (VNA) match trace from 800 to 1000 MHz, with a reflection at one distance.</summary>
+    Friend Function Match() As GraphWind
+        Dim T As New SingleTrace With {.Points = 100, .StartFreq = 800, .StopFreq = 1000, .TraceName = "Match", .Vp = 0.66, .Loss = 0.1, .StopDist = 20}
+        For j As Integer = 0 To 100
+            T.Mag(j) = -20
+            T.Phase(j) = -j * 0.5
+            T.Yvalue(j) = T.Mag(j)
+        Next
+        Return Graph({T}, New GraphOptions With {.MeasClass = 1, .MeasID = 1, .Units = 22, .RawDataUnits = 22, .GraphPoints = 100, .Xauto = True, .Yauto = True, .FileName = "match.shf"})
     End Function
 End Module

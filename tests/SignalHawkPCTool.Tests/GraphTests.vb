@@ -1,0 +1,139 @@
+Public Class GraphTests
+    Inherits UiTest
+
+    <Fact>
+    Public Sub ToolsZoomAddMarkerAndLimitWhereClicked()
+        Dim G As GraphWind = Graph({Spectrum()}, SpectrumOptions())
+        Main.ZoomInToolStripMenuItem.PerformClick()
+        ClickAt(G, 130, -60)
+        Assert.Equal(50, G.G_Options.Xmax - G.G_Options.Xmin, 0)
+        Assert.Equal(130, (G.G_Options.Xmax + G.G_Options.Xmin) / 2, 0)
+        Assert.Equal(-60, (G.G_Options.Ymax + G.G_Options.Ymin) / 2, 0)
+
+        Main.AutoscaleToolStripMenuItem.PerformClick()
+        Assert.True(G.G_Options.Xmin <= 100 AndAlso G.G_Options.Xmax >= 200 AndAlso G.G_Options.Ymin <= -80 AndAlso G.G_Options.Ymax >= -40)
+
+        Main.AddMarkerToolStripMenuItem.PerformClick()
+        ClickAt(G, 150.2, -60)
+        Assert.Equal("M1: (150.00, -40.00)", G.Pesgo1.PeAnnotation.Tables(0).Text(0, 0))
+        Assert.True(G.Pesgo1.PeAnnotation.Tables(0).Show)
+
+        Main.AddUpperToolStripMenuItem.PerformClick()
+        ClickAt(G, 120, -70)
+        Assert.Equal("LIMIT TEST FAILED", G.Pesgo1.PeAnnotation.Tables(2).Text(0, 0))
+        Assert.Equal(Color.Red, G.Pesgo1.PeColor.PointColors(0, 50))
+
+        Main.HideMarkerToolStripMenuItem.PerformClick()
+        Assert.Equal(6, Main.CursorMode)
+        Raise(G.Pesgo1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Dim Px, Py As Integer
+        G.Pesgo1.PeFunction.ConvPixelToGraph(0, Px, Py, 150, -40, False, False, True)
+        Raise(G.Pesgo1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, Px, Py, 0))
+        Assert.False(G.G_Options.MState(0))
+        Raise(G.Pesgo1, "OnKeyPress", New KeyPressEventArgs(Chr(27)))
+        Assert.Equal(0, Main.CursorMode)
+    End Sub
+
+    <Fact>
+    Public Sub ChartMenuChoiceReachesTheGraph()
+        Dim G As GraphWind = Graph({Spectrum()}, SpectrumOptions())
+        Raise(G.Pesgo1, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 50, 50, 0))
+        Assert.Equal("Zoom &In", G.Pesgo1.ContextMenuStrip.Items(8).Text)
+        G.Pesgo1.ContextMenuStrip.Items(8).PerformClick()
+        Assert.Equal(1, Main.CursorMode)
+        Assert.True(Main.ZoomInToolStripMenuItem.Checked)
+    End Sub
+
+    <Fact>
+    Public Sub PointerPositionShowsInStatusBar()
+        Dim G As GraphWind = Graph({Spectrum()}, SpectrumOptions())
+        Dim Px, Py As Integer
+        G.Pesgo1.PeFunction.ConvPixelToGraph(0, Px, Py, 125, -60, False, False, True)
+        Raise(G.Pesgo1, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, Px, Py, 0))
+        Assert.Matches("^\(12[45]\.\d\d MHz, -(59|60)\.\d\d dBm\)$", Main.CoordLabel.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CopiedTracePastesIntoAnotherGraph()
+        Dim A As GraphWind = Graph({Spectrum(100, "From A")}, SpectrumOptions())
+        Dim B As GraphWind = Graph({Spectrum(100, "In B")}, SpectrumOptions())
+        A.Activate()
+        Main.CopyToolStripMenuItem.PerformClick()
+        B.Activate()
+        Main.PasteToolStripMenuItem.PerformClick()
+        Assert.Equal(1, B.G_Options.NumTraces)
+        Assert.Equal("From A", B(1).TraceName)
+        Assert.Equal(2, B.Pesgo1.PeData.Subsets)
+        A.Activate()
+        Answering("No", Sub() Main.CutToolStripMenuItem.PerformClick())
+        Assert.True(A.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub VnaViewsSwitchMeasurementAndSmithChart()
+        Dim G As GraphWind = Match()
+        Assert.True(Main.DTFButton.Visible)
+        Main.DTFButton.PerformClick()
+        Assert.Equal(2, G.G_Options.MeasID)
+        Assert.Equal("Distance (m)", G.Pesgo1.PeString.XAxisLabel)
+        Assert.Equal(G(0).StopDist, G.Pesgo1.PeData.Xii(0, 100), 3)
+        Main.CableButton.PerformClick()
+        Assert.Equal("Cable Loss (dB)", G.Pesgo1.PeString.YAxisLabel)
+        Assert.Equal("Frequency (MHz)", G.Pesgo1.PeString.XAxisLabel)
+        Main.SmithButton.PerformClick()
+        Assert.True(G.G_Options.SmithMode AndAlso G.Pepso1.Visible)
+        Assert.False(Main.ExportTextToolStripMenuItem.Enabled)
+        Main.SmithButton.PerformClick()
+        Assert.False(G.Pepso1.Visible)
+        Graph({Spectrum()}, SpectrumOptions())
+        Assert.False(Main.DTFButton.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub OptionsOkAppliesNewUnitAndListsMasks()
+        Dim G As GraphWind = Graph({Spectrum()}, SpectrumOptions())
+        Dim Masks As New List(Of String)
+        WhenShown(Of OptionWind)(Sub(W)
+                                     Masks.AddRange(W.PredefLimitList.Items.Cast(Of String))
+                                     W.PickUnit4.Checked = True
+                                     W.OK1.PerformClick()
+                                 End Sub, Sub() Main.OptionsToolStripMenuItem.PerformClick())
+        Assert.Contains("Narrowband 12.5 kHz", Masks)
+        Assert.Equal(8, G.G_Options.Units)
+        Assert.Equal("Voltage (dBuV)", G.Pesgo1.PeString.YAxisLabel)
+        Assert.Equal(-40 + 10 * Math.Log10(50) + 90, G.Pesgo1.PeData.Yii(0, 50), 3)
+    End Sub
+
+    <Fact>
+    Public Sub DtfWizardListsShippedCablesAndAppliesTheChosenOne()
+        Dim G As GraphWind = Match()
+        Main.DTFButton.PerformClick()
+        Dim Cables As New List(Of String)
+        WhenShown(Of DTFWizardWind)(Sub(W)
+                                        Cables.AddRange(W.CableNameBox.Items.Cast(Of String))
+                                        W.CableNameBox.SelectedIndex = Cables.IndexOf("RG-213")
+                                        W.OK_Button.PerformClick()
+                                    End Sub, Sub() Main.DTFWizButton.PerformClick())
+        Assert.Contains("LMR-400", Cables)
+        Assert.Equal("RG-213", G(0).Cable)
+        Assert.Equal(0.66, G(0).Vp)
+        Assert.Equal(0.26, G(0).Loss)
+        Assert.Equal(150 * 0.66 * 100 / 200, G(0).MaxDist, 3)
+    End Sub
+
+    <Fact>
+    Public Sub ChosenAntennaGainChangesFieldStrength()
+        Dim T As SingleTrace = Spectrum()
+        T.MeasString1 = "None"
+        Dim G As GraphWind = Graph({T}, SpectrumOptions().With(Sub(o) o.MeasID = 29))
+        Dim Before As Double = G.Pesgo1.PeData.Yii(0, 10)
+        WhenShown(Of AntennaListEditor)(Sub(W)
+                                            W.DataGridView1.CurrentCell = W.DataGridView1.Item(0, 1)
+                                            W.OK_Button.PerformClick()
+                                        End Sub, Sub() Main.AntennaListToolStripMenuItem.PerformClick())
+        Assert.Equal("Yagi 800-1000", G(0).MeasString1)
+        Assert.Equal(9.5, G(0).MeasDoub3)
+        Assert.Equal(Before - 9.5, G.Pesgo1.PeData.Yii(0, 10), 3)
+        Assert.Equal("Antenna Gain: 9.5 dB ", G.Pesgo1.PeAnnotation.Tables(3).Text(4, 2))
+    End Sub
+End Class
