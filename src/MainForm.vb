@@ -477,10 +477,9 @@ Partial Class MainForm
                 Link.TransferManyFromSH(Paths(i), Folder, Names(i), If(Settings.SaveToFile, Settings.SubDirStyle, 0), Settings.SaveToFile AndAlso Settings.Delete, FullPaths, Counts(i), Not Settings.SaveToFile)
                 Copied.AddRange(FullPaths)
             Next
-            If Settings.SaveToFile Then NowFileDir = Folder
-            If Not Settings.DisplayInPCTool Then Exit Sub
             For Each Name As String In Copied
-                If FileType = "Trace" Then
+                If Not Settings.DisplayInPCTool Then
+                ElseIf FileType = "Trace" Then
                     OpenOne(Name)
                 Else
                     Dim Viewer As New Form With {.Text = IO.Path.GetFileName(Name), .Owner = Me, .ClientSize = New Size(480, 360)}
@@ -488,6 +487,7 @@ Partial Class MainForm
                     Viewer.Show()
                 End If
             Next
+            If Settings.SaveToFile Then NowFileDir = Folder
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         Finally

@@ -72,7 +72,7 @@ Module Helpers
         AddHandler Timer.Tick, Sub()
                                    For Each Open As Form In Application.OpenForms
                                        If Open.GetType.Name = "MessageBoxForm" Then
-                                           Texts.Add(String.Join(" ", Open.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & Open.Text)
+                                           Texts.Add(Open.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Open) & " " & Open.Text)
                                            Open.Close()
                                            Exit For
                                        End If
