@@ -136,4 +136,24 @@ Public Class GraphTests
         Assert.Equal(Before - 9.5, G.Pesgo1.PeData.Yii(0, 10), 3)
         Assert.Equal("Antenna Gain: 9.5 dB ", G.Pesgo1.PeAnnotation.Tables(3).Text(4, 2))
     End Sub
+    <Fact>
+    Public Sub DraggedMarkerAndTraceDropIntoAnotherGraph()
+        Dim Marked As GraphOptions = SpectrumOptions()
+        Marked.MState(0) = True
+        Marked.MFreq(0) = 150
+        Dim A As GraphWind = Graph({Spectrum(100, "From A")}, Marked)
+        Dim B As GraphWind = Graph({Spectrum(100, "In B")}, SpectrumOptions())
+        A.Activate()
+        Dim Px, Py As Integer
+        B.Pesgo1.PeFunction.ConvPixelToGraph(0, Px, Py, 120, -60, False, False, True)
+        Dim At As Point = B.Pesgo1.PointToScreen(New Point(Px, Py))
+        Main.DragType = 2
+        Main.DragNum = 0
+        Raise(B, "OnDragDrop", New DragEventArgs(New DataObject("x"), 0, At.X, At.Y, DragDropEffects.Move, DragDropEffects.Move))
+        Assert.True(B.G_Options.MState(0))
+        Assert.Equal(120, B.G_Options.MFreq(0))
+        Main.DragType = 3
+        Raise(B, "OnDragDrop", New DragEventArgs(New DataObject("x"), 0, At.X, At.Y, DragDropEffects.Move, DragDropEffects.Move))
+        Assert.Equal("From A", B(1).TraceName)
+    End Sub
 End Class
