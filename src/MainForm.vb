@@ -16,7 +16,7 @@ Partial Class MainForm
     ''' <summary>The "My Lists" folder ships beside the program, under MyPCToolDir.</summary>
     Friend ProgramDataDir As String = My.Application.Info.DirectoryPath
     Friend StartTraceDir As String = ""
-    Friend NowFileDir As String = ""
+    Friend NowFileDir As String = MyDocumentsDir & MyPCToolDir
     Private TraceClip As SingleTrace = Nothing
 
     Private Const FileHeader As String = "SignalHawk PCTool trace file"
