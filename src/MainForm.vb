@@ -453,9 +453,7 @@ Partial Class MainForm
     ''' temporary folder when they are only shown) and shows them when asked.
     ''' </summary>
     Friend Sub GetFromSH(ByVal FileType As String)
-        Dim Link As New ActiveSyncDialog
-        Try
-            If Not Link.OpenSH() Then Exit Sub
+        WithSH(Sub(Link)
             Dim Paths() As String = If(FileType = "Trace", {GlobalConst.TracesPath, GlobalConst.ExternalTracesPath}, {GlobalConst.PicturesPath, GlobalConst.ExternalPicturesPath})
             Dim Chooser As New SHtoPC
             Dim Boxes() As ListBox = {Chooser.SHMemoryBox, Chooser.SHExternalBox}
@@ -465,7 +463,7 @@ Partial Class MainForm
                 Next
             Next
             Chooser.SetFilesType(FileType)
-            If Chooser.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+            If Chooser.ShowDialog(Me) <> DialogResult.OK Then Return
             Dim Settings As SHtoPCClass = Chooser.SHtoPC_Settings
             Dim Folder As String = If(Settings.SaveToFile, Settings.PCDirectory, IO.Path.Combine(IO.Path.GetTempPath(), "SignalHawk"))
             Dim Names()() As String = {Settings.MemoryFileNames, Settings.ExternalFileNames}
@@ -488,11 +486,7 @@ Partial Class MainForm
                 End If
             Next
             If Settings.SaveToFile Then NowFileDir = Folder
-        Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
-        Finally
-            Link.Close()
-        End Try
+        End Sub)
     End Sub
 
     Private Sub SendFolderToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SendFolderToolStripMenuItem.Click
@@ -504,14 +498,7 @@ Partial Class MainForm
 
     ''' <summary>Copies a PC folder, with its sub-folders, to a folder of the device.</summary>
     Friend Sub SendToSH(ByVal PCFolder As String, ByVal SHFolder As String)
-        Dim Link As New ActiveSyncDialog
-        Try
-            If Link.OpenSH() Then Link.DirToSH(SHFolder, PCFolder)
-        Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
-        Finally
-            Link.Close()
-        End Try
+        WithSH(Sub(Link) Link.DirToSH(SHFolder, PCFolder))
     End Sub
 
     Private Sub UpgradeToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UpgradeToolStripMenuItem.Click
@@ -521,12 +508,18 @@ Partial Class MainForm
 
     ''' <summary>Clears the device's old software, copies the new one to SystemPath and starts it.</summary>
     Friend Sub UpgradeSH(ByVal PCFolder As String)
+        WithSH(Sub(Link)
+                   Link.CleanupSH()
+                   Link.DirToSH(GlobalConst.SystemPath, PCFolder)
+                   Link.RunExeOnSH(GlobalConst.SystemPath & "\SignalHawk.exe")
+               End Sub)
+    End Sub
+
+    ''' <summary>Connects to the Signal Hawk, does Work, says what went wrong, and closes the link (the dialog's FormClosing disconnects).</summary>
+    Private Sub WithSH(ByVal Work As Action(Of ActiveSyncDialog))
         Dim Link As New ActiveSyncDialog
         Try
-            If Not Link.OpenSH() Then Exit Sub
-            Link.CleanupSH()
-            Link.DirToSH(GlobalConst.SystemPath, PCFolder)
-            Link.RunExeOnSH(GlobalConst.SystemPath & "\SignalHawk.exe")
+            If Link.OpenSH() Then Work(Link)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         Finally

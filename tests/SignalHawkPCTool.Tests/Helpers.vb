@@ -45,16 +45,12 @@ Module Helpers
         Return G
     End Function
 
-    ''' <summary>Runs Action, and while it waits, hands the first form of type T that opens to Answer (which may close it).</summary>
-    Friend Sub WhenShown(Of T As Form)(ByVal Answer As Action(Of T), ByVal Action As Action)
+    ''' <summary>Runs Action; while it waits (in a dialog or message box), Handle sees each open form until it returns True for one.</summary>
+    Friend Sub Watch(ByVal Handle As Func(Of Form, Boolean), ByVal Action As Action)
         Dim Timer As New Timer With {.Interval = 100}
         AddHandler Timer.Tick, Sub()
                                    For Each Open As Form In Application.OpenForms
-                                       If TypeOf Open Is T AndAlso Open.Visible Then
-                                           Timer.Stop()
-                                           Answer(CType(Open, T))
-                                           Exit For
-                                       End If
+                                       If Open.Visible AndAlso Handle(Open) Then Exit For
                                    Next
                                End Sub
         Timer.Start()
@@ -65,26 +61,39 @@ Module Helpers
         End Try
     End Sub
 
+    ''' <summary>Runs Action and hands the first form of type T that it shows to Answer (which closes it).</summary>
+    Friend Sub WhenShown(Of T As Form)(ByVal Answer As Action(Of T), ByVal Action As Action)
+        Dim Done As Boolean = False
+        Watch(Function(Open)
+                  If Done OrElse Not TypeOf Open Is T Then Return False
+                  Done = True
+                  Answer(CType(Open, T))
+                  Return True
+              End Function, Action)
+    End Sub
+
     ''' <summary>Runs Action and closes the message boxes it shows; returns their texts.</summary>
     Friend Function MessagesOf(ByVal Action As Action) As List(Of String)
         Dim Texts As New List(Of String)
-        Dim Timer As New Timer With {.Interval = 100}
-        AddHandler Timer.Tick, Sub()
-                                   For Each Open As Form In Application.OpenForms
-                                       If Open.GetType.Name = "MessageBoxForm" Then
-                                           Texts.Add(Open.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Open) & " " & Open.Text)
-                                           Open.Close()
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        Timer.Start()
-        Try
-            Action()
-        Finally
-            Timer.Stop()
-        End Try
+        Watch(Function(Open)
+                  If Open.GetType.Name <> "MessageBoxForm" Then Return False
+                  Texts.Add(Open.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Open) & " " & Open.Text)
+                  Open.Close()
+                  Return True
+              End Function, Action)
         Return Texts
+    End Function
+
+    ''' <summary>Runs Action and answers each message box it shows by clicking the button named Button; returns how many.</summary>
+    Friend Function Answering(ByVal Button As String, ByVal Action As Action) As Integer
+        Dim Count As Integer = 0
+        Watch(Function(Open)
+                  If Open.GetType.Name <> "MessageBoxForm" Then Return False
+                  Count += 1
+                  Open.Controls.OfType(Of Button).First(Function(B) B.Text.Replace("&", "") = Button).PerformClick()
+                  Return True
+              End Function, Action)
+        Return Count
     End Function
 
     Friend Function TempFolder() As String
@@ -94,33 +103,6 @@ Module Helpers
     End Function
 End Module
 
-Module Answers
-    ''' <summary>Runs Action and answers each message box it shows by clicking the button named Button.</summary>
-    Friend Function Answering(ByVal Button As String, ByVal Action As Action) As Integer
-        Dim Count As Integer = 0
-        Dim Timer As New Timer With {.Interval = 100}
-        AddHandler Timer.Tick, Sub()
-                                   For Each Open As Form In Application.OpenForms
-                                       If Open.GetType.Name = "MessageBoxForm" Then
-                                           For Each B As Button In Open.Controls.OfType(Of Button)()
-                                               If B.Text.Replace("&", "") = Button Then
-                                                   Count += 1
-                                                   B.PerformClick()
-                                                   Exit Sub
-                                               End If
-                                           Next
-                                       End If
-                                   Next
-                               End Sub
-        Timer.Start()
-        Try
-            Action()
-        Finally
-            Timer.Stop()
-        End Try
-        Return Count
-    End Function
-End Module
 
 Module OptionsExtension
     <Runtime.CompilerServices.Extension>
