@@ -15,13 +15,15 @@ Public Class FileTests
     End Function
 
     <Fact>
-    Public Sub SavedGraphOpensAgainUnchanged()
+    Public Sub SavedAsGraphOpensAgainUnchanged()
         Dim Folder As String = TempFolder()
         Dim Name As String = IO.Path.Combine(Folder, "a.shm")
-        Dim G As GraphWind = MarkedSpectrum(Name)
-        Assert.True(Main.SaveOne(Name, G, GlobalConst.Const_LatestFormatRev))
+        Dim G As GraphWind = MarkedSpectrum("new.shm")
+        Choosing(Main.SaveFileDialog1, Name, Sub() Main.SaveAsToolStripMenuItem.PerformClick())
+        Assert.Equal("a.shm", G.Text)
+        Assert.Equal(Folder, Main.NowFileDir)
+        Dim First As String = IO.File.ReadAllText(Name)
         Dim Again As GraphWind = Main.OpenOne(Name)
-        Assert.NotNull(Again)
         Assert.Equal(G(0).Yvalue.Take(101), Again(0).Yvalue.Take(101))
         Assert.Equal("Trace A", Again(0).TraceName)
         Assert.Equal(200.0, Again(0).StopFreq)
@@ -30,10 +32,8 @@ Public Class FileTests
         Assert.Equal("LIMIT TEST FAILED", Again.Pesgo1.PeAnnotation.Tables(2).Text(0, 0))
         Dim Settings As Gigasoft.ProEssentials.TableData = Again.Pesgo1.PeAnnotation.Tables(3)
         Assert.StartsWith("Lat: 48", Settings.Text(Settings.Rows - 2, 0))
-        Dim First As String = IO.File.ReadAllText(Name)
-        Assert.True(Main.SaveOne(Name, Again, GlobalConst.Const_LatestFormatRev))
+        Main.SaveToolStripMenuItem.PerformClick()
         Assert.Equal(First, IO.File.ReadAllText(Name))
-        Assert.Equal(Folder, Main.NowFileDir)
     End Sub
 
     <Fact>
@@ -54,7 +54,7 @@ Public Class FileTests
     End Sub
 
     <Fact>
-    Public Sub FilesNamedAtStartOpenAsGraphs()
+    Public Sub FilesNamedAtStartOrChosenTogetherOpenAsGraphs()
         Dim Folder As String = TempFolder()
         For Each N As String In {"x.shm", "y.shm"}
             Dim Saved As GraphWind = MarkedSpectrum(N)
@@ -66,6 +66,9 @@ Public Class FileTests
         Form.GetType.GetMethod("MainForm_Load", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Form, {Form, EventArgs.Empty})
         Global.SignalHawkPCTool.My.MyProject.Application.StartFile = ""
         Assert.Equal({"x.shm", "y.shm"}, Form.MdiChildren.Select(Function(f) f.Text).OrderBy(Function(t) t).ToArray())
+        Form.StartTraceDir = Folder
+        Choosing(Form.OpenFileDialog1, """x.shm"" ""y.shm""", Sub() Form.OpenToolStripMenuItem.PerformClick())
+        Assert.Equal(4, Form.MdiChildren.Length)
     End Sub
 
     <Fact>

@@ -96,6 +96,21 @@ Module Helpers
         Return Count
     End Function
 
+    ''' <summary>Runs Action and, in the file dialog Dialog that it opens, types Name and presses Open or Save.</summary>
+    Friend Sub Choosing(ByVal Dialog As FileDialog, ByVal Name As String, ByVal Action As Action)
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Watch(Function(Open)
+                  If Open.GetType.Name <> "DialogForm" Then Return False
+                  For i As Integer = 1 To 10 ' the dialog lists the folder in the background
+                      Threading.Thread.Sleep(50)
+                      Application.DoEvents()
+                  Next
+                  CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(Dialog), ComboBox).Text = Name
+                  CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(Dialog), Button).PerformClick()
+                  Return True
+              End Function, Action)
+    End Sub
+
     Friend Function TempFolder() As String
         Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "shpc" & Guid.NewGuid.ToString("N"))
         IO.Directory.CreateDirectory(Folder)
