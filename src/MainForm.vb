@@ -319,7 +319,7 @@ Partial Class MainForm
         Dim Lines() As String = Text.Split(New String() {vbCrLf}, 4, StringSplitOptions.None)
         If Lines.Length < 4 OrElse Lines(0) <> FileHeader OrElse Not Lines(1).StartsWith("Rev=") OrElse Not Lines(2).StartsWith("Csum=") Then Throw New Exception("This is not a trace file.")
         Select Case Val(Lines(1).Substring(4))
-            Case 3, 4, 5
+            Case 3 To GlobalConst.Const_LatestFormatRev
             Case Else
                 Throw New Exception("Unknown file revision " & Lines(1).Substring(4) & ".")
         End Select
