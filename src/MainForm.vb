@@ -209,7 +209,7 @@ Partial Class MainForm
         If ActiveMdiChild IsNot Nothing Then ActiveMdiChild.Close()
     End Sub
 
-    ''' <summary>Writes the graph to FileName in file revision Rev; a single trace saved as .shf holds trace 0 only. False when the write fails.</summary>
+    ''' <summary>Writes the graph to FileName in file revision Rev. False when the write fails.</summary>
     Friend Function SaveOne(ByVal FileName As String, ByVal Graph As GraphWind, ByVal Rev As Integer) As Boolean
         Dim Holder As New System.Text.StringBuilder("", GlobalConst.Const_TraceFileSize)
         Dim OldName As String = Graph.G_Options.FileName
@@ -219,11 +219,7 @@ Partial Class MainForm
         Next
         Try
             Graph.G_Options.FileName = FileName
-            If Graph.G_Options.NumTraces = 0 AndAlso IO.Path.GetExtension(FileName) = ".shf" Then
-                FormatFile(Rev, Graph.G_Options, Traces, 0, Holder)
-            Else
-                FormatFile(Rev, Graph.G_Options, Traces, Graph.G_Options.NumTraces, Holder)
-            End If
+            FormatFile(Rev, Graph.G_Options, Traces, Graph.G_Options.NumTraces, Holder)
             IO.File.WriteAllText(FileName, Holder.ToString)
             StartTraceDir = IO.Path.GetDirectoryName(IO.Path.GetFullPath(FileName))
             NowFileDir = StartTraceDir
