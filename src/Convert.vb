@@ -464,7 +464,7 @@ Friend Class Convert
                     Output = 0
                 End If
             Case 299
-                Output = Value
+                Output = Value / 2
             Case Else
                 ' The -999 result lets U1toU2's callers detect a target unit that isn't handled.
                 Output = -999

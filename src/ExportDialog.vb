@@ -56,7 +56,8 @@ Friend Class ExportDialog
     ''' by the last accepted Filename.
     ''' </summary>
     Private Sub PathAndName_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles PCDirBox.Validating
-        If IsValidFileNameOrPath(PCDirBox.Text) Then
+        ' Empty text is tested first because GetDirectoryName rejects an empty string.
+        If PCDirBox.Text <> "" AndAlso IsValidFileNameOrPath(PCDirBox.Text) Then
             If System.IO.Directory.Exists(System.IO.Path.GetDirectoryName(PCDirBox.Text)) Then
                 If System.IO.Path.GetFileNameWithoutExtension(PCDirBox.Text) = "" Then
                     PCDirBox.Text = Filename

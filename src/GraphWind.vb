@@ -2288,9 +2288,9 @@ Friend Class GraphWind
             Case 2    ' CursorZoomOut:
                 Pesgo1.Cursor = MyZoomOutCursor
                 Pesgo1.PeUserInterface.Cursor.Hand = 0
-                Pesgo1.PeUserInterface.HotSpot.Data = True
-                Pesgo1.PeUserInterface.HotSpot.GraphAnnotation = CType(-1, AnnotationHotSpot)
-                Pesgo1.PeUserInterface.HotSpot.XAxisLineAnnotation = CType(-1, AnnotationHotSpot) '20061107 New hotspot
+                Pesgo1.PeUserInterface.HotSpot.Data = False
+                Pesgo1.PeUserInterface.HotSpot.GraphAnnotation = AnnotationHotSpot.None
+                Pesgo1.PeUserInterface.HotSpot.XAxisLineAnnotation = AnnotationHotSpot.None '20061107 New hotspot
             Case 3    ' CursorMarker:
                 Pesgo1.Cursor = MyMarkerCursor
                 Pesgo1.PeUserInterface.Cursor.Hand = 0
@@ -3394,7 +3394,7 @@ Friend Class GraphWind
 
     End Function
 
-    Private Sub GraphWind_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Friend Sub GraphWind_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         MainForm.EnableCommands(True)
         EnableMeasureCommands()
 

@@ -29,9 +29,35 @@ Partial Class MainForm
 
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         EnableCommands(False)
-        For Each Name As String In My.Application.StartFile.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
-            OpenOne(Name)
+        AddHandler Controls.OfType(Of MdiClient).First.ControlRemoved, AddressOf MainForm_MdiChildActivate
+        OpenStartFiles()
+    End Sub
+
+    ''' <summary>
+    ''' Opens the files of StartFile, whose arguments are joined by spaces: the pieces are joined
+    ''' again until they name a file, so that paths holding spaces open too.
+    ''' </summary>
+    Friend Sub OpenStartFiles()
+        Dim Name As String = ""
+        For Each Part As String In My.Application.StartFile.Split(" "c)
+            Name &= Part
+            If IO.File.Exists(Name) Then
+                OpenOne(Name)
+                Name = ""
+            ElseIf Name <> "" Then
+                Name &= " "
+            End If
         Next
+        If Name.Trim <> "" Then OpenOne(Name.Trim)
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono a graph's Activated comes only when it is first shown, and no MdiChildActivate
+    ''' when one closes: the commands follow the active graph here, also when a graph leaves the
+    ''' MDI client, queued so that they come after a closing graph's FormClosed.
+    ''' </summary>
+    Private Sub MainForm_MdiChildActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MdiChildActivate
+        BeginInvoke(Sub() If ActiveGraph() Is Nothing Then EnableCommands(False) Else ActiveGraph().GraphWind_Activated(Me, e))
     End Sub
 
 #Region " Commands "
@@ -112,6 +138,7 @@ Partial Class MainForm
     Private Sub Measurement_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MatchButton.Click, DTFButton.Click, CableButton.Click, MatchToolStripMenuItem.Click, DTFToolStripMenuItem.Click, CableLossToolStripMenuItem.Click
         Dim Graph As GraphWind = ActiveGraph()
         If Graph Is Nothing Then Exit Sub
+        Graph.EndSmith()
         Dim NewOptions As New GraphOptions
         CopyClass(NewOptions, Graph.G_Options)
         If sender Is MatchButton OrElse sender Is MatchToolStripMenuItem Then
@@ -122,7 +149,6 @@ Partial Class MainForm
             NewOptions.MeasID = 3
         End If
         NewOptions.Xauto = True
-        Graph.EndSmith()
         Graph.UserSettings(NewOptions)
         Graph.Redraw()
     End Sub
@@ -137,11 +163,23 @@ Partial Class MainForm
         If ActiveGraph() IsNot Nothing Then ActiveGraph().OpenDTF_Sub()
     End Sub
 
-    ''' <summary>On OK with a field-strength graph active, the chosen antenna goes to its trace and the graph is redrawn with the new gain.</summary>
+    ''' <summary>
+    ''' On OK the edited list is written back under its header line, blank rows left out; with a
+    ''' field-strength graph active, the chosen antenna goes to its trace and the graph is redrawn with the new gain.
+    ''' </summary>
     Private Sub AntennaListToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AntennaListToolStripMenuItem.Click
         Dim Graph As GraphWind = ActiveGraph()
         Dim Editor As New AntennaListEditor
-        If Editor.ShowDialog(Me) <> DialogResult.OK OrElse Graph Is Nothing OrElse Editor.CurrentAntennaName Is Nothing Then Exit Sub
+        If Editor.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+        Dim Lines As New List(Of String) From {String.Join(",", Editor.DataGridView1.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))}
+        For Each Row As DataGridViewRow In Editor.DataGridView1.Rows
+            Dim Line As String = String.Join(",", Row.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))
+            If Line.Trim(","c, " "c) <> "" Then Lines.Add(Line)
+        Next
+        GC.Collect() ' the editor leaves its reader of the list open: collected, it lets go of the file
+        GC.WaitForPendingFinalizers()
+        IO.File.WriteAllLines(ProgramDataDir & MyPCToolDir & "\My Lists\AntennaTypeSettings.csv", Lines)
+        If Graph Is Nothing OrElse Editor.CurrentAntennaName Is Nothing Then Exit Sub
         If Graph.G_Options.MeasID <> 29 Then Exit Sub
         Dim Chosen() As SingleTrace = {New SingleTrace}
         CopyClass(Chosen(0), Graph(0))
@@ -414,7 +452,7 @@ Partial Class MainForm
             Using Picture As New Bitmap(Chart.Width, Chart.Height)
                 Chart.DrawToBitmap(Picture, New Rectangle(0, 0, Chart.Width, Chart.Height))
                 If Where = 0 Then
-                    Clipboard.SetImage(Picture)
+                    Clipboard.SetImage(New Bitmap(Picture)) ' a copy that outlives Picture: the clipboard reads it when something pastes
                 ElseIf Format = 1 Then
                     Picture.Save(FileName, Imaging.ImageFormat.Bmp)
                 ElseIf Format = 2 Then

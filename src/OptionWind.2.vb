@@ -15,9 +15,8 @@ Partial Friend Class OptionWind
         Dim NumTraces As Integer = 0
 
         Loading = True
-        ' Arrays are reference types, so this shares the caller's array instead of copying it.
-        ' After OK, the caller gets back whatever array Local_Offsets refers to.
-        Local_Offsets = Offsets
+        ' The dialog edits its own copy of the offsets; only OK hands it back to the caller.
+        Local_Offsets = CType(Offsets.Clone(), Double())
 
         ' Load into local arrays
         CopyClass(O_Options, GraphWind.G_Options)

@@ -460,6 +460,8 @@ Partial Friend Class OptionWind
 					If (O_Options.MeasClass = 2) Then
 						TmpMax = Math.Max(Math.Abs(NewYmax), Math.Abs(NewYmin))
 						TmpExp = FindExponent(TmpMax)
+						' The prefix shown settles the exponent before the values are scaled, as when the dialog opens.
+						ScaleLabel(O_Options.MeasClass, O_Options.MeasID, NewUnits, TmpExp, TmpExp)
 						ScaleB = TmpExp
 						NewYmax = RoundFloat(NewYmax * 10 ^ TmpExp)
 						NewYmin = RoundFloat(NewYmin * 10 ^ TmpExp)

@@ -579,7 +579,7 @@ Partial Class OptionWind
         '
         Me.GridBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.GridBox.FormattingEnabled = True
-        Me.GridBox.Items.AddRange(New Object() {"None", "Horizontal", "Vertical", "Both"})
+        Me.GridBox.Items.AddRange(New Object() {"Both", "Vertical", "Horizontal", "None"})
         Me.GridBox.Location = New System.Drawing.Point(172, 37)
         Me.GridBox.Name = "GridBox"
         Me.GridBox.Size = New System.Drawing.Size(140, 21)

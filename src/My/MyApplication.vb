@@ -20,5 +20,15 @@ Namespace My
             End Try
         End Sub
 
+        ''' <summary>
+        ''' A second start hands its command line here: its files open in the running main window
+        ''' as the first start's do.
+        ''' </summary>
+        Private Sub StartFromNextInstance(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupNextInstanceEventArgs) Handles Me.StartupNextInstance
+            StartFile = ""
+            StartFromFile(sender, New Microsoft.VisualBasic.ApplicationServices.StartupEventArgs(e.CommandLine))
+            My.Forms.MainForm.OpenStartFiles()
+        End Sub
+
     End Class
 End Namespace

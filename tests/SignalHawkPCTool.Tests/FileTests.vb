@@ -55,7 +55,8 @@ Public Class FileTests
 
     <Fact>
     Public Sub FilesNamedAtStartOrChosenTogetherOpenAsGraphs()
-        Dim Folder As String = TempFolder()
+        Dim Folder As String = IO.Path.Combine(TempFolder(), "my traces")
+        IO.Directory.CreateDirectory(Folder)
         For Each N As String In {"x.shm", "y.shm"}
             Dim Saved As GraphWind = MarkedSpectrum(N)
             Main.SaveOne(IO.Path.Combine(Folder, N), Saved, GlobalConst.Const_LatestFormatRev)
@@ -69,6 +70,11 @@ Public Class FileTests
         Form.StartTraceDir = Folder
         Choosing(Form.OpenFileDialog1, """x.shm"" ""y.shm""", Sub() Form.OpenToolStripMenuItem.PerformClick())
         Assert.Equal(4, Form.MdiChildren.Length)
+        Dim App As Object = Global.SignalHawkPCTool.My.MyProject.Application
+        Dim Second As New ApplicationServices.StartupNextInstanceEventArgs(New ObjectModel.ReadOnlyCollection(Of String)({IO.Path.Combine(Folder, "x.shm")}), True)
+        App.GetType.GetMethod("StartFromNextInstance", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(App, {App, Second})
+        Global.SignalHawkPCTool.My.MyProject.Application.StartFile = ""
+        Assert.Equal(5, Form.MdiChildren.Length)
     End Sub
 
     <Fact>
@@ -97,8 +103,14 @@ Public Class FileTests
     End Sub
 
     <Fact>
-    Public Sub GraphPictureGoesToPngFile()
+    Public Sub GraphPictureGoesToPngFileOrClipboardAndCancelDoesNothing()
         Dim G As GraphWind = Graph({Spectrum()}, SpectrumOptions())
+        Clipboard.Clear()
+        WhenShown(Of ExportDialog)(Sub(D) D.Cancel_Button.PerformClick(), Sub() Main.ExportGraphicToolStripMenuItem.PerformClick())
+        Assert.False(Clipboard.ContainsImage())
+        WhenShown(Of ExportDialog)(Sub(D) D.OK_Button.PerformClick(), Sub() Main.ExportGraphicToolStripMenuItem.PerformClick())
+        Assert.True(Clipboard.ContainsImage())
+        Assert.Null(Record.Exception(Sub() Clipboard.GetImage())) ' Mono reads the picture given only now
         Dim Name As String = IO.Path.Combine(TempFolder(), "g.png")
         Main.ExportGraphic(G, 1, 3, Name)
         Using Picture As New Bitmap(Name)

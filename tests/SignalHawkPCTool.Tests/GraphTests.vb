@@ -10,6 +10,11 @@ Public Class GraphTests
         Assert.Equal(130, (G.G_Options.Xmax + G.G_Options.Xmin) / 2, 0)
         Assert.Equal(-60, (G.G_Options.Ymax + G.G_Options.Ymin) / 2, 0)
 
+        Main.ZoomOutToolStripMenuItem.PerformClick()
+        Assert.Empty(MessagesOf(Sub() ClickAt(G, 150, -40)))
+        Assert.Equal(100, G.G_Options.Xmax - G.G_Options.Xmin, 0)
+        Assert.Equal(150, (G.G_Options.Xmax + G.G_Options.Xmin) / 2, 0)
+
         Main.AutoscaleToolStripMenuItem.PerformClick()
         Assert.True(G.G_Options.Xmin <= 100 AndAlso G.G_Options.Xmax >= 200 AndAlso G.G_Options.Ymin <= -80 AndAlso G.G_Options.Ymax >= -40)
 
@@ -80,28 +85,67 @@ Public Class GraphTests
         Main.CableButton.PerformClick()
         Assert.Equal("Cable Loss (dB)", G.Pesgo1.PeString.YAxisLabel)
         Assert.Equal("Frequency (MHz)", G.Pesgo1.PeString.XAxisLabel)
+        Assert.Equal(-10, G.Pesgo1.PeData.Yii(0, 50), 3)
         Main.SmithButton.PerformClick()
         Assert.True(G.G_Options.SmithMode AndAlso G.Pepso1.Visible)
         Assert.False(Main.ExportTextToolStripMenuItem.Enabled)
-        Main.SmithButton.PerformClick()
-        Assert.False(G.Pepso1.Visible)
+        Main.MatchButton.PerformClick()
+        Assert.False(G.G_Options.SmithMode OrElse G.Pepso1.Visible)
+        Assert.Equal(1, G.G_Options.MeasID)
         Graph({Spectrum()}, SpectrumOptions())
         Assert.False(Main.DTFButton.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub CommandsFollowTheActiveGraphAndTheClose()
+        Dim A As GraphWind = Graph({Spectrum()}, SpectrumOptions())
+        Dim V As GraphWind = Match()
+        A.Activate()
+        Assert.False(Main.MatchButton.Visible)
+        V.Activate()
+        Assert.True(Main.MatchButton.Visible)
+        Answering("No", Sub() Main.CloseToolStripMenuItem.PerformClick())
+        Application.DoEvents()
+        Assert.Same(A, Main.ActiveMdiChild)
+        Assert.True(Main.SaveToolStripMenuItem.Enabled AndAlso Main.ToolsToolStripMenuItem.Visible)
+        Assert.False(Main.MatchButton.Visible)
+        Answering("No", Sub() Main.CloseToolStripMenuItem.PerformClick())
+        Application.DoEvents()
+        Assert.False(Main.SaveToolStripMenuItem.Enabled OrElse Main.ToolsToolStripMenuItem.Visible)
     End Sub
 
     <Fact>
     Public Sub OptionsOkAppliesNewUnitAndListsMasks()
         Dim G As GraphWind = Graph({Spectrum()}, SpectrumOptions())
         Dim Masks As New List(Of String)
+        Dim Shown As String = ""
+        Dim Ymax As Double = G.G_Options.Ymax
         WhenShown(Of OptionWind)(Sub(W)
                                      Masks.AddRange(W.PredefLimitList.Items.Cast(Of String))
+                                     Shown = W.GridBox.Text
+                                     W.GridBox.Text = "Horizontal"
                                      W.PickUnit4.Checked = True
+                                     Assert.Equal(Ymax + 10 * Math.Log10(50) + 90, Val(W.YmaxvalBox.Text), 3)
                                      W.OK1.PerformClick()
                                  End Sub, Sub() Main.OptionsToolStripMenuItem.PerformClick())
         Assert.Contains("Narrowband 12.5 kHz", Masks)
+        Assert.Equal("Both", Shown)
+        Assert.Equal(Gigasoft.ProEssentials.Enums.GridLineControl.Ygrid, G.Pesgo1.PeGrid.LineControl)
         Assert.Equal(8, G.G_Options.Units)
         Assert.Equal("Voltage (dBuV)", G.Pesgo1.PeString.YAxisLabel)
         Assert.Equal(-40 + 10 * Math.Log10(50) + 90, G.Pesgo1.PeData.Yii(0, 50), 3)
+    End Sub
+
+    <Fact>
+    Public Sub OptionsCancelKeepsTheOffset()
+        Dim G As GraphWind = Graph({Spectrum()}, SpectrumOptions())
+        Dim Before As Double = G.Pesgo1.PeData.Yii(0, 50)
+        WhenShown(Of OptionWind)(Sub(W)
+                                     W.OffsetBox.Text = "30"
+                                     W.Cancel1.PerformClick()
+                                 End Sub, Sub() Main.ScaleSettingsToolStripMenuItem.PerformClick())
+        Main.AutoscaleToolStripMenuItem.PerformClick()
+        Assert.Equal(Before, G.Pesgo1.PeData.Yii(0, 50))
     End Sub
 
     <Fact>
@@ -122,15 +166,35 @@ Public Class GraphTests
     End Sub
 
     <Fact>
-    Public Sub ChosenAntennaGainChangesFieldStrength()
+    Public Sub EditedAntennaListIsKeptAndTheChosenGainChangesFieldStrength()
+        Dim List As String = IO.Path.Combine(Main.ProgramDataDir, "SignalHawk PCTool", "My Lists", "AntennaTypeSettings.csv")
+        Dim Shipped() As String = IO.File.ReadAllLines(List)
         Dim T As SingleTrace = Spectrum()
         T.MeasString1 = "None"
         Dim G As GraphWind = Graph({T}, SpectrumOptions().With(Sub(o) o.MeasID = 29))
         Dim Before As Double = G.Pesgo1.PeData.Yii(0, 10)
-        WhenShown(Of AntennaListEditor)(Sub(W)
-                                            W.DataGridView1.CurrentCell = W.DataGridView1.Item(0, 1)
-                                            W.OK_Button.PerformClick()
-                                        End Sub, Sub() Main.AntennaListToolStripMenuItem.PerformClick())
+        Try
+            WhenShown(Of AntennaListEditor)(Sub(W)
+                                                W.DataGridView1.Rows.RemoveAt(2)
+                                                W.DataGridView1.Item(5, 0).Value = "3"
+                                                W.DataGridView1.Item(0, 2).Value = "Horn 1000-6000"
+                                                W.DataGridView1.CurrentCell = W.DataGridView1.Item(0, 1)
+                                                W.OK_Button.PerformClick()
+                                            End Sub, Sub() Main.AntennaListToolStripMenuItem.PerformClick())
+            Assert.Equal({Shipped(0), "Dipole 400-500,1,100,400,500,3,0,0,0", Shipped(2), "Horn 1000-6000,,,,,,,,"}, IO.File.ReadAllLines(List))
+            Dim Again As String = ""
+            WhenShown(Of AntennaListEditor)(Sub(W)
+                                                Again = W.DataGridView1.Item(0, 2).Value
+                                                W.DataGridView1.Item(0, 0).Value = "Cancelled"
+                                                W.Cancel_Button.PerformClick()
+                                            End Sub, Sub() Main.AntennaListToolStripMenuItem.PerformClick())
+            Assert.Equal("Horn 1000-6000", Again)
+            Assert.StartsWith("Dipole", IO.File.ReadAllLines(List)(1))
+        Finally
+            GC.Collect() ' the editor keeps its reader of the list open until it is collected
+            GC.WaitForPendingFinalizers()
+            IO.File.WriteAllLines(List, Shipped)
+        End Try
         Assert.Equal("Yagi 800-1000", G(0).MeasString1)
         Assert.Equal(9.5, G(0).MeasDoub3)
         Assert.Equal(Before - 9.5, G.Pesgo1.PeData.Yii(0, 10), 3)

@@ -128,12 +128,13 @@ Module OptionsExtension
 End Module
 
 Module Mouse
-    ''' <summary>Moves the pointer over the chart pixel that shows graph point (X, Y) and clicks there.</summary>
+    ''' <summary>Moves the pointer over the chart pixel that shows graph point (X, Y) and clicks there (press, then click).</summary>
     Friend Sub ClickAt(ByVal G As GraphWind, ByVal X As Double, ByVal Y As Double)
         Dim Px, Py As Integer
         G.Pesgo1.PeFunction.ConvPixelToGraph(0, Px, Py, X, Y, False, False, True)
         Cursor.Position = G.Pesgo1.PointToScreen(New Point(Px, Py))
         Application.DoEvents()
+        Raise(G.Pesgo1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, Px, Py, 0))
         Raise(G.Pesgo1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, Px, Py, 0))
     End Sub
 
