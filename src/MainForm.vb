@@ -18,6 +18,7 @@ Partial Class MainForm
     Friend StartTraceDir As String = ""
     Friend NowFileDir As String = MyDocumentsDir & MyPCToolDir
     Private TraceClip As SingleTrace = Nothing
+    Private LastActive As Form = Nothing
 
     Private Const FileHeader As String = "SignalHawk PCTool trace file"
     ''' <summary>Fields written as frequencies through FreqStr (a whole number of Hz); other doubles go through _ToStr.</summary>
@@ -29,7 +30,7 @@ Partial Class MainForm
 
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         EnableCommands(False)
-        AddHandler Controls.OfType(Of MdiClient).First.ControlRemoved, AddressOf MainForm_MdiChildActivate
+        AddHandler Application.Idle, AddressOf FollowActiveGraph
         OpenStartFiles()
     End Sub
 
@@ -52,12 +53,14 @@ Partial Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Under Mono a graph's Activated comes only when it is first shown, and no MdiChildActivate
-    ''' when one closes: the commands follow the active graph here, also when a graph leaves the
-    ''' MDI client, queued so that they come after a closing graph's FormClosed.
+    ''' Under Mono a graph's Activated, and MdiChildActivate, come only when it is first shown: when
+    ''' the active graph changes or closes, the commands are set here as GraphWind_Activated and
+    ''' GraphWind_FormClosed set them, once the events of the change are done.
     ''' </summary>
-    Private Sub MainForm_MdiChildActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MdiChildActivate
-        BeginInvoke(Sub() If ActiveGraph() Is Nothing Then EnableCommands(False) Else ActiveGraph().GraphWind_Activated(Me, e))
+    Private Sub FollowActiveGraph(ByVal sender As Object, ByVal e As System.EventArgs)
+        If ActiveMdiChild Is LastActive Then Exit Sub
+        LastActive = ActiveMdiChild
+        If ActiveGraph() Is Nothing Then EnableCommands(False) Else ActiveGraph().GraphWind_Activated(Me, e)
     End Sub
 
 #Region " Commands "
