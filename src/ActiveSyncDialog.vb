@@ -471,7 +471,7 @@ Class ActiveSyncDialog
             ' becomes "nameold.txt" and "SignalHawk.exe" becomes "SignalHawkold.txt" in the Old
             ' folder.
             TempName = TempName.Remove(TempName.Length - 4) & "old.txt"
-            RenameDir(TempFullPath, "\FlashFX Disk\Old\" & TempName)
+            If Not RenameDir(TempFullPath, "\FlashFX Disk\Old\" & TempName) Then MsgBox("Warning on: " & TempName)
         ElseIf TempName.EndsWith(".ttf") OrElse TempName = "custom.txt" Then
             ''do nothing
         Else

@@ -64,7 +64,7 @@ Public Class AntennaListEditor
                 Else 'load the selected file
                     Try
                         Dim i As Integer = 0
-                        Do
+                        Do Until (sr.Peek = -1) ' EOF = -1, an empty file too
                             Line = sr.ReadLine
                             Dim array() As String
                             array = Nothing
@@ -80,7 +80,7 @@ Public Class AntennaListEditor
                             ' A row is added after every line read, so grid row i - 1 already
                             ' exists when the next data line is written into it.
                             DataGridView1.Rows.Add()
-                        Loop Until (sr.Peek = -1) ' EOF = -1 
+                        Loop
 
                     Catch e4 As Exception
                         Throw e4
@@ -91,10 +91,11 @@ Public Class AntennaListEditor
             End With
             ' The row that is current after loading is reported at once, so the caller gets values
             ' even if the user never clicks a row.
-            GetSelectedAntenna(Me.DataGridView1.CurrentRow.Index)
+            If Me.DataGridView1.CurrentRow IsNot Nothing Then GetSelectedAntenna(Me.DataGridView1.CurrentRow.Index) ' none from an empty file
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, Me.Text)
         End Try
+        sr.Close()
     End Sub
     Dim PreviousRow As Integer = 0
     Dim Inhibit As Boolean = False

@@ -268,7 +268,7 @@ Friend Class Convert
         Select Case FromUnits
             Case 22, 21, 23, 24, 25, 20, 299
                 Output = UnitsToRLdB(InputPoint, FromUnits)
-                If Output < -999 Then
+                If Output < -998 Then
                     Return -999
                 End If
                 ' A change of 1 dB in the offset moves a return-loss reading by 2 dB. For example,
@@ -284,7 +284,7 @@ Friend Class Convert
                 Return Output
             Case Else
                 Output = UnitsTodBm(InputPoint, FromUnits)
-                If Output < -999 Then
+                If Output < -998 Then
                     Return -999
                 End If
                 Output = Output - OldOffset + NewOffset

@@ -146,8 +146,8 @@ Class DTFWizardWind
 
     Private Sub LoadSettings(ByVal Trace As Integer)
 
-        ' This guards the radio-button handlers so that filling the controls does not write back
-        ' into DTF.
+        ' This guards the radio-button and cable handlers so that filling the controls does not
+        ' write back into DTF.
         Loading = True
 
         ' set up cable settings
@@ -209,7 +209,8 @@ Class DTFWizardWind
     End Sub
 
     Private Sub CableNameBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CableNameBox.SelectedIndexChanged
-        ' This assumes SelectedIndex is a valid CableList index.
+        ' Filling the controls for a trace (Loading), or a name that is not in the list, picks no cable.
+        If Loading OrElse CableNameBox.SelectedIndex < 0 Then Exit Sub
         Dim Str As String = CableList(CableNameBox.SelectedIndex).Name
         Dim Vp As Double = CableList(CableNameBox.SelectedIndex).Vp
         Dim Loss As Double = CableList(CableNameBox.SelectedIndex).Loss

@@ -14,6 +14,7 @@ Friend Class ExportDialog
         Format_WMF.Checked = True
         Where = 0
         To_Clip.Checked = True
+        WhereToChanged(sender, e) ' setting Checked raises no Click
     End Sub
 
     ''' <summary>
@@ -171,8 +172,9 @@ Friend Class ExportDialog
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        ' File export with no accepted name closes as Cancel rather than OK.
-        If (To_File.Checked = True) AndAlso (Filename = "") Then
+        ' File export with no accepted name closes as Cancel rather than OK. A format click may
+        ' already have made an empty name a bare extension such as ".wmf".
+        If (To_File.Checked = True) AndAlso (System.IO.Path.GetFileNameWithoutExtension(Filename) = "") Then
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
             Me.Close()
             Exit Sub

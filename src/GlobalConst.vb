@@ -577,10 +577,10 @@ Friend Class GlobalConst
             Part90_C.X(12) = 0.05
             Part90_C.X(13) = 0.05
             Part90_C.X(14) = GlobalMaxFreq
-            ' This evaluates to 43 + 13.01 = 56.01, and the value is relative because every Yrel
-            ' is True here.
-            Part90_C.Y(0) = 43.0 + 10.0 * Math.Log10(20.0)
-            Part90_C.Y(1) = 43.0 + 10.0 * Math.Log10(20.0)
+            ' This evaluates to -(43 + 13.01) = -56.01, and the value is relative because every
+            ' Yrel is True here.
+            Part90_C.Y(0) = -(43.0 + 10.0 * Math.Log10(20.0))
+            Part90_C.Y(1) = -(43.0 + 10.0 * Math.Log10(20.0))
             Part90_C.Y(2) = -35.0
             Part90_C.Y(3) = -35.0
             Part90_C.Y(4) = -25.0
@@ -592,8 +592,8 @@ Friend Class GlobalConst
             Part90_C.Y(10) = -25.0
             Part90_C.Y(11) = -35.0
             Part90_C.Y(12) = -35.0
-            Part90_C.Y(13) = 43.0 + 10.0 * Math.Log10(20.0)
-            Part90_C.Y(14) = 43.0 + 10.0 * Math.Log10(20.0)
+            Part90_C.Y(13) = -(43.0 + 10.0 * Math.Log10(20.0))
+            Part90_C.Y(14) = -(43.0 + 10.0 * Math.Log10(20.0))
         End Sub
         Public Sub NewPart90_D()
             Part90_D = New LimitDef(8)

@@ -294,7 +294,8 @@ Friend Class GraphWind
         G_Traces(0).MeasDoub1 = FromTraces(0).MeasDoub1
         G_Traces(0).MeasDoub2 = FromTraces(0).MeasDoub2
         G_Traces(0).MeasDoub3 = FromTraces(0).MeasDoub3
-        UserSettings(G_Options)
+        ' UserSettings(G_Options) replots only on a change of units or offset, so the graph is rebuilt.
+        Redraw()
     End Function
 
     Private Sub DataTables()
@@ -798,7 +799,7 @@ Friend Class GraphWind
 
                 Select Case G_Options.MeasID
                     Case 29 'field strength
-                        Conv_Y = Convert.FieldStrength_BatchConvert(G_Traces(i).Yvalue, G_Traces(i).Points, G_Options.RawDataUnits, G_Options.Units, 0, NewOffsets(i), G_Traces(i).StartFreq, G_Traces(i).StopFreq, G_Traces(i).MeasDoub3)
+                        Conv_Y = Convert.FieldStrength_BatchConvert(G_Traces(i).Yvalue, G_Traces(i).Points, G_Options.RawDataUnits, L_Options.Units, 0, NewOffsets(i), G_Traces(i).StartFreq, G_Traces(i).StopFreq, G_Traces(i).MeasDoub3)
                     Case Else
                         Conv_Y = Convert.BatchConvert(G_Traces(i).Yvalue, G_Options.RawDataUnits, L_Options.Units, 0, NewOffsets(i))
                 End Select
@@ -2223,6 +2224,7 @@ Friend Class GraphWind
 
             End If
         End If
+        T_DTFWind.Dispose()
     End Sub
 
     Friend Sub Redraw()
@@ -2643,7 +2645,7 @@ Friend Class GraphWind
 
     End Sub
 
-    Private Sub ClickGraph(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseClick, MyBase.MouseClick, Pesgo1.MouseClick
+    Private Sub ClickGraph(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseClick, Pesgo1.MouseClick
         'get pos
         Dim MyPt As Point = MousePosition
         Dim x, y As Double
@@ -3113,7 +3115,7 @@ Friend Class GraphWind
                     ActualRight = Convert.FreqRound(ActualRight)
                 End If
                 Ytemp = G_Options.LStored(LineCount).Y(ActualIndex - 1)
-                If G_Options.LStored(LineCount).Yrel(ActualIndex) Then
+                If G_Options.LStored(LineCount).Yrel(ActualIndex - 1) Then
                     Ytemp = Ytemp + G_Options.LStored(LineCount).RefY
                 End If
                 NewY = Convert.Interp(ActualLeft, Freq, ActualRight, Power, Ytemp)

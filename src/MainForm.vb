@@ -179,8 +179,6 @@ Partial Class MainForm
             Dim Line As String = String.Join(",", Row.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(c.Value)))
             If Line.Trim(","c, " "c) <> "" Then Lines.Add(Line)
         Next
-        GC.Collect() ' the editor leaves its reader of the list open: collected, it lets go of the file
-        GC.WaitForPendingFinalizers()
         IO.File.WriteAllLines(ProgramDataDir & MyPCToolDir & "\My Lists\AntennaTypeSettings.csv", Lines)
         If Graph Is Nothing OrElse Editor.CurrentAntennaName Is Nothing Then Exit Sub
         If Graph.G_Options.MeasID <> 29 Then Exit Sub
@@ -191,7 +189,6 @@ Partial Class MainForm
         Chosen(0).MeasDoub2 = Val(Editor.CurrentAntennaEnd)
         Chosen(0).MeasDoub3 = Val(Editor.CurrentAntennaGain)
         Graph.CopyFSTrace(Chosen, Graph.G_Options)
-        Graph.Redraw()
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click

@@ -422,6 +422,7 @@ Partial Friend Class OptionWind
             ' Predefined Limit List and into 
             'Limit Mask
             '
+            TypeFile.Close()
             TypeFile = New StreamReader(FilePath)
             Dim Ln As String = TypeFile.ReadLine 'Read header
             LineNumber += 1
@@ -485,7 +486,7 @@ Partial Friend Class OptionWind
                         '
                         'Set all points to relative
                         '
-                        For I = 0 To LimitMask(MaskNumber).NumPoints - 1
+                        For I = 0 To LimitMask(MaskNumber).NumPoints
                             LimitMask(MaskNumber).Yrel(I) = True
                         Next I
 
@@ -606,7 +607,7 @@ Partial Friend Class OptionWind
                     ' RefY is filled only if at least one point is Y-relative, and it is set once
                     ' per line.
                     If O_Limit(LineNum).Yrel(I) AndAlso O_Limit(LineNum).RefY < -998 Then
-                        O_Limit(LineNum).RefY = U1toU2(.Ymax, .Units, .RawDataUnits, 0, 0)
+                        O_Limit(LineNum).RefY = U1toU2(.Ymax * 10 ^ (-ScaleB), .Units, .RawDataUnits, 0, 0)
                         Exit For
                     End If
                 Next I
@@ -742,6 +743,7 @@ Partial Friend Class OptionWind
         Dim CustomNumPoints As Integer = O_Limit(LineNum).NumPoints
         Dim DefinesNames As Boolean = True
         Dim OldX(CustomNumPoints), OldY(CustomNumPoints), NewX(CustomNumPoints), NewY(CustomNumPoints) As Double
+        Dim OldRel(CustomNumPoints), NewRel(CustomNumPoints) As Boolean
         Dim GoodCoords As New Collection
         Dim LowestNum, I, K As Integer
         Dim LowestValue As Double
@@ -758,9 +760,10 @@ Partial Friend Class OptionWind
             For I = 0 To CustomNumPoints
                 OldX(I) = O_Limit(LineNum).X(I)
                 OldY(I) = O_Limit(LineNum).Y(I)
+                OldRel(I) = O_Limit(LineNum).Yrel(I)
             Next I
 
-            ' This is a selection sort that moves X and Y together. The test is a strict
+            ' This is a selection sort that moves X, Y and Yrel together. The test is a strict
             ' less-than, so points with equal X keep their original order. GoodCoords holds, keyed
             ' by index text, the indices already placed.
             For K = 0 To CustomNumPoints
@@ -781,6 +784,7 @@ Partial Friend Class OptionWind
 
                 NewX(K) = OldX(LowestNum)
                 NewY(K) = OldY(LowestNum)
+                NewRel(K) = OldRel(LowestNum)
 
                 GoodCoords.Add(LowestNum, LowestNum.ToString)
             Next K
@@ -789,6 +793,7 @@ Partial Friend Class OptionWind
 
                 O_Limit(LineNum).X(I) = NewX(I)
                 O_Limit(LineNum).Y(I) = NewY(I)
+                O_Limit(LineNum).Yrel(I) = NewRel(I)
 
             Next I
 

@@ -373,6 +373,11 @@ Partial Friend Class OptionWind
 		End Try
 	End Sub
 
+	''' <summary>The button of Units: PickUnit1 to PickUnit6 hold the units in the order OpenFromGraphWind names them.</summary>
+	Private Function UnitButton(ByVal Units As Integer) As RadioButton
+		Return UnitsGroupBox.Controls.Item("PickUnit" & CStr(Array.IndexOf(If(O_Options.MeasClass = 1, {22, 21, 23, 24, 25, 299}, {0, 6, 16, 8, 9, 10}), Units) + 1))
+	End Function
+
 	Private Sub PickUnits_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles PickUnit1.CheckedChanged, PickUnit2.CheckedChanged, PickUnit3.CheckedChanged, PickUnit4.CheckedChanged, PickUnit5.CheckedChanged, PickUnit6.CheckedChanged
 		Dim NewUnits As Integer
 		NewUnits = 99
@@ -417,7 +422,7 @@ Partial Friend Class OptionWind
 				Else
 					MsgBox("Error 3080", MsgBoxStyle.OkOnly)
 					Loading = True
-					CType(UnitsGroupBox.Controls.Item("PickUnit" & CStr(O_Options.Units + 1)), RadioButton).Checked = True
+					UnitButton(O_Options.Units).Checked = True
 					Loading = False
 					Exit Sub
 				End If
@@ -440,7 +445,7 @@ Partial Friend Class OptionWind
 				Else
 					MsgBox("Error 3090", MsgBoxStyle.OkOnly)
 					Loading = True
-					CType(UnitsGroupBox.Controls.Item("PickUnit" & CStr(O_Options.Units + 1)), RadioButton).Checked = True
+					UnitButton(O_Options.Units).Checked = True
 					Loading = False
 					Exit Sub
 				End If
@@ -454,7 +459,7 @@ Partial Friend Class OptionWind
 					NewYmax = U1toU2(NewYmax, O_Options.Units, NewUnits, 0, 0)
 					NewYmin = O_Options.Ymin * 10 ^ (-ScaleB) ' has to scale down before unit conversion, then scale up
 					NewYmin = U1toU2(NewYmin, O_Options.Units, NewUnits, 0, 0)
-					If ((NewYmax < -998) Or (NewYmin < -998)) Then MsgBox("Error 3100. Unit conversion error!", MsgBoxStyle.OkOnly)
+					If ((NewYmax < -998) Or (NewYmin < -998)) Then Throw New Exception("Error 3100. Unit conversion error!")
 					' In the power meter class the new exponent comes from the larger magnitude of
 					' the two bounds. Log-mag units always use exponent 0.
 					If (O_Options.MeasClass = 2) Then
@@ -489,7 +494,7 @@ Partial Friend Class OptionWind
 					' Loading stops the handler running again when the old radio button is
 					' rechecked.
 					Loading = True
-					CType(UnitsGroupBox.Controls.Item("PickUnit" & CStr(O_Options.Units + 1)), RadioButton).Checked = True
+					UnitButton(O_Options.Units).Checked = True
 					Loading = False
 					Exit Sub
 				End Try

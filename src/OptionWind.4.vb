@@ -172,7 +172,7 @@ Partial Class OptionWind
                 ' RefY is filled in at most once. After the first relative point sets it, RefY is
                 ' no longer below -998 and later points skip this.
                 If O_Limit(LimitIndex).Yrel(J) = True AndAlso O_Limit(LimitIndex).RefY < -998 Then 'rel and no ref
-                    O_Limit(LimitIndex).RefY = U1toU2(O_Options.Ymax, O_Options.Units, O_Options.RawDataUnits)
+                    O_Limit(LimitIndex).RefY = U1toU2(O_Options.Ymax * 10 ^ (-ScaleB), O_Options.Units, O_Options.RawDataUnits)
                     RefYBox.Text = O_Limit(LimitIndex).RefY.ToString("G")
                 End If
             Next
@@ -620,7 +620,7 @@ Partial Class OptionWind
             ' A relative power needs a reference. When none exists, Ymax is converted to raw units
             ' and used, so the subtraction below has a real value.
             If O_Limit(LimitIndex).RefY < -998 Then 'rel and no ref
-                O_Limit(LimitIndex).RefY = U1toU2(O_Options.Ymax, O_Options.Units, O_Options.RawDataUnits)
+                O_Limit(LimitIndex).RefY = U1toU2(O_Options.Ymax * 10 ^ (-ScaleB), O_Options.Units, O_Options.RawDataUnits)
                 RefYBox.Text = O_Limit(LimitIndex).RefY.ToString("G")
             End If
 

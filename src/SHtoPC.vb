@@ -92,7 +92,7 @@ Class SHtoPC
         If My.Computer.FileSystem.DirectoryExists(PCDirectoryTextBox.Text) Then
             FolderBrowserDialog1.SelectedPath = PCDirectoryTextBox.Text
         Else
-            FolderBrowserDialog1.SelectedPath = MainForm.MyDocumentsDir + MainForm.MyPCToolDir + "\My Pictures"
+            FolderBrowserDialog1.SelectedPath = MainForm.MyDocumentsDir + MainForm.MyPCToolDir + "\My " + m_FileType + "s"
         End If
     End Sub
 

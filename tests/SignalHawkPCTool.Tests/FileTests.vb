@@ -111,6 +111,14 @@ Public Class FileTests
         WhenShown(Of ExportDialog)(Sub(D) D.OK_Button.PerformClick(), Sub() Main.ExportGraphicToolStripMenuItem.PerformClick())
         Assert.True(Clipboard.ContainsImage())
         Assert.Null(Record.Exception(Sub() Clipboard.GetImage())) ' Mono reads the picture given only now
+        Dim Result As DialogResult
+        WhenShown(Of ExportDialog)(Sub(D)
+                                       D.Format_PNG.PerformClick()
+                                       D.To_File.PerformClick()
+                                       D.OK_Button.PerformClick()
+                                       Result = D.DialogResult
+                                   End Sub, Sub() Main.ExportGraphicToolStripMenuItem.PerformClick())
+        Assert.Equal(DialogResult.Cancel, Result) ' a file with no name: the format gave it only ".png"
         Dim Name As String = IO.Path.Combine(TempFolder(), "g.png")
         Main.ExportGraphic(G, 1, 3, Name)
         Using Picture As New Bitmap(Name)

@@ -152,19 +152,70 @@ Public Class GraphTests
 
     <Fact>
     Public Sub DtfWizardListsShippedCablesAndAppliesTheChosenOne()
-        Dim G As GraphWind = Match()
+        Dim G As GraphWind = Match(2)
         Main.DTFButton.PerformClick()
         Dim Cables As New List(Of String)
+        Dim Shown As String = ""
         WhenShown(Of DTFWizardWind)(Sub(W)
                                         Cables.AddRange(W.CableNameBox.Items.Cast(Of String))
+                                        Shown = W.LossBox.Text
+                                        W.Next_Button.PerformClick()
                                         W.CableNameBox.SelectedIndex = Cables.IndexOf("RG-213")
                                         W.OK_Button.PerformClick()
                                     End Sub, Sub() Main.DTFWizButton.PerformClick())
         Assert.Contains("LMR-400", Cables)
-        Assert.Equal("RG-213", G(0).Cable)
-        Assert.Equal(0.66, G(0).Vp)
-        Assert.Equal(0.26, G(0).Loss)
-        Assert.Equal(150 * 0.66 * 100 / 200, G(0).MaxDist, 3)
+        Assert.Equal("0.100", Shown) ' the trace's own loss, not the listed RG-58's
+        Assert.Equal(0.1, G(0).Loss)
+        Assert.Equal("RG-213", G(1).Cable)
+        Assert.Equal(0.66, G(1).Vp)
+        Assert.Equal(0.26, G(1).Loss)
+        Assert.Equal(150 * 0.66 * 100 / 200, G(1).MaxDist, 3)
+    End Sub
+
+    <Fact>
+    Public Sub FieldStrengthTakesTheNewUnitAndAnUnknownUnitIsFlagged()
+        Dim G As GraphWind = Graph({Spectrum()}, SpectrumOptions().With(Sub(o) o.MeasID = 29))
+        Dim Before As Double = G.Pesgo1.PeData.Yii(0, 50)
+        WhenShown(Of OptionWind)(Sub(W)
+                                     W.PickUnit4.Checked = True
+                                     W.OK1.PerformClick()
+                                 End Sub, Sub() Main.OptionsToolStripMenuItem.PerformClick())
+        Assert.Equal("Voltage (dBuV/m)", G.Pesgo1.PeString.YAxisLabel)
+        Assert.Equal(Before + 10 * Math.Log10(50) + 90, G.Pesgo1.PeData.Yii(0, 50), 3)
+        Assert.Equal(-999.0, SignalHawkPCTool.Convert.U1toU2(-10, 20, 22, 0, 1))
+    End Sub
+
+    <Fact>
+    Public Sub LimitsKeepTheirLevelsReferenceAndRelativePoints()
+        Dim Noise As SingleTrace = Spectrum()
+        Noise.Yvalue(50) = -80
+        Dim Part90 As GraphOptions = SpectrumOptions().With(Sub(o) o.LState(0) = True)
+        LoadLimit(Part90.LStored(0), "Part90-C", 150, -40)
+        Assert.Equal("LIMIT TEST FAILED", Graph({Noise}, Part90).Pesgo1.PeAnnotation.Tables(2).Text(0, 0)) ' noise 36 dB below the reference, the mask 56 dB
+
+        ' In watts the dialog shows 1E-7 W as 100 nW; the points come out of order, the middle one relative.
+        Dim Watts As GraphOptions = SpectrumOptions().With(Sub(o)
+                                                               o.Units = 6
+                                                               o.Yauto = False
+                                                               o.Ymax = 0.0000001
+                                                               o.Ymin = 0
+                                                               o.LState(0) = True
+                                                               o.LStored(0) = New LimitDef(2) With {.X = {180, 120, 150}, .Y = {-50, -60, 10}, .Yrel = {False, False, True}}
+                                                           End Sub)
+        Dim G As GraphWind = Graph({Spectrum()}, Watts)
+        WhenShown(Of OptionWind)(Sub(W) W.OK1.PerformClick(), Sub() Main.OptionsToolStripMenuItem.PerformClick())
+        Dim Sorted As LimitDef = G.G_Options.LStored(0)
+        Assert.Equal({120.0, 150.0, 180.0}, Sorted.X.Take(3))
+        Assert.Equal({False, True, False}, Sorted.Yrel.Take(3))
+        Assert.Equal(-40, Sorted.RefY, 3)
+
+        WhenShown(Of OptionWind)(Sub(W)
+                                     W.PredefLimitList.SelectedIndex = W.PredefLimitList.Items.IndexOf("Narrowband 12.5 kHz")
+                                     W.OK1.PerformClick()
+                                 End Sub, Sub() Main.OptionsToolStripMenuItem.PerformClick())
+        Dim Mask As LimitDef = G.G_Options.LStored(0)
+        Assert.Equal("Narrowband 12.5 kHz", Mask.Name)
+        Assert.True(Mask.Yrel.Take(Mask.NumPoints + 1).All(Function(Relative) Relative)) ' the end point too
     End Sub
 
     <Fact>
@@ -181,6 +232,7 @@ Public Class GraphTests
                                                 W.DataGridView1.Item(5, 0).Value = "3"
                                                 W.DataGridView1.Item(0, 2).Value = "Horn 1000-6000"
                                                 W.DataGridView1.CurrentCell = W.DataGridView1.Item(0, 1)
+                                                Assert.Equal({"200", "800", "1000"}, {W.TextBox3.Text, W.TextBox4.Text, W.TextBox5.Text})
                                                 W.OK_Button.PerformClick()
                                             End Sub, Sub() Main.AntennaListToolStripMenuItem.PerformClick())
             Assert.Equal({Shipped(0), "Dipole 400-500,1,100,400,500,3,0,0,0", Shipped(2), "Horn 1000-6000,,,,,,,,"}, IO.File.ReadAllLines(List))
@@ -193,8 +245,6 @@ Public Class GraphTests
             Assert.Equal("Horn 1000-6000", Again)
             Assert.StartsWith("Dipole", IO.File.ReadAllLines(List)(1))
         Finally
-            GC.Collect() ' the editor keeps its reader of the list open until it is collected
-            GC.WaitForPendingFinalizers()
             IO.File.WriteAllLines(List, Shipped)
         End Try
         Assert.Equal("Yagi 800-1000", G(0).MeasString1)

@@ -142,14 +142,18 @@ Module Mouse
         GetType(Control).GetMethod(Method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {e})
     End Sub
 
-    ''' <summary>A one-port (VNA) match trace from 800 to 1000 MHz, with a reflection at one distance.</summary>
-    Friend Function Match() As GraphWind
-        Dim T As New SingleTrace With {.Points = 100, .StartFreq = 800, .StopFreq = 1000, .TraceName = "Match", .Vp = 0.66, .Loss = 0.1, .StopDist = 20}
-        For j As Integer = 0 To 100
-            T.Mag(j) = -20
-            T.Phase(j) = -j * 0.5
-            T.Yvalue(j) = T.Mag(j)
+    ''' <summary>Count one-port (VNA) match traces on RG-58 from 800 to 1000 MHz, with a reflection at one distance.</summary>
+    Friend Function Match(Optional ByVal Count As Integer = 1) As GraphWind
+        Dim Traces(Count - 1) As SingleTrace
+        For k As Integer = 0 To Count - 1
+            Dim T As New SingleTrace With {.Points = 100, .StartFreq = 800, .StopFreq = 1000, .TraceName = "Match", .Cable = "RG-58", .Vp = 0.66, .Loss = 0.1, .StopDist = 20}
+            For j As Integer = 0 To 100
+                T.Mag(j) = -20
+                T.Phase(j) = -j * 0.5
+                T.Yvalue(j) = T.Mag(j)
+            Next
+            Traces(k) = T
         Next
-        Return Graph({T}, New GraphOptions With {.MeasClass = 1, .MeasID = 1, .Units = 22, .RawDataUnits = 22, .GraphPoints = 100, .Xauto = True, .Yauto = True, .FileName = "match.shf"})
+        Return Graph(Traces, New GraphOptions With {.MeasClass = 1, .MeasID = 1, .Units = 22, .RawDataUnits = 22, .GraphPoints = 100, .NumTraces = Count - 1, .Xauto = True, .Yauto = True, .FileName = "match.shf"})
     End Function
 End Module
