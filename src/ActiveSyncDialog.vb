@@ -453,16 +453,16 @@ Class ActiveSyncDialog
     ''' and custom.txt are kept, and everything else is deleted.
     ''' </summary>
     Friend Sub CleanupOne(ByVal TempName As String, ByVal TempFullPath As String, ByVal TempAttr As Integer)
-        Dim TempList2b As FileList
+        Dim SubList As FileList
         ' EndsWith and the name compare are case-sensitive, so a ".DLL" file falls through to the
         ' delete branch.
         If (TempAttr And 16) = 16 Then ''It's another dir!
             ''Must recurse for each subfolder
-            TempList2b = GetSHFileList(TempFullPath & "\*")
-            If TempList2b IsNot Nothing Then
+            SubList = GetSHFileList(TempFullPath & "\*")
+            If SubList IsNot Nothing Then
                 ''Loop through all files and folders recursively
-                For Each InfoOnFile2b As FileInformation In TempList2b
-                    CleanupOne(InfoOnFile2b.FileName, TempFullPath & "\" & InfoOnFile2b.FileName, InfoOnFile2b.FileAttributes)
+                For Each SubInfo As FileInformation In SubList
+                    CleanupOne(SubInfo.FileName, TempFullPath & "\" & SubInfo.FileName, SubInfo.FileAttributes)
                 Next
             End If
 

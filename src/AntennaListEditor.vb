@@ -66,11 +66,11 @@ Public Class AntennaListEditor
                         Dim i As Integer = 0
                         Do Until (sr.Peek = -1) ' EOF = -1, an empty file too
                             Line = sr.ReadLine
-                            Dim array() As String
-                            array = Nothing
-                            array = Line.Split(","c)
+                            Dim Fields() As String
+                            Fields = Nothing
+                            Fields = Line.Split(","c)
                             Dim ii As Integer = 0
-                            For Each s As String In array
+                            For Each s As String In Fields
                                 If i > 0 Then
                                     DataGridView1.Item(ii, i - 1).Value = s
                                 End If

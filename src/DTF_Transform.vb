@@ -174,33 +174,33 @@ Class DTF_Transform
         Dim loopcntr As Integer
         Dim cnt1 As Double
         Dim cnt2, cnt3, cnt4 As Integer
-        Dim LMixValue, UMixValue As Complex
-        Dim LMixxer As Integer
+        Dim Twiddle, TwiddleStep As Complex
+        Dim HalfSpan As Integer
         Dim DIVFactor As Double
 
         ' Bit-reversal reorder, one-based. The point count must be a power of two.
         cnt2 = 1
         For loopcntr = 1 To FFT_NumPoints_1rel
             If cnt2 > loopcntr Then CplxSwap(Data(cnt2), Data(loopcntr))
-            LMixxer = CInt(Math.Floor(FFT_NumPoints_1rel / 2))
-            Do While LMixxer >= 2 AndAlso cnt2 > LMixxer
-                cnt2 -= LMixxer : LMixxer = CInt(Math.Floor(LMixxer / 2))
+            HalfSpan = CInt(Math.Floor(FFT_NumPoints_1rel / 2))
+            Do While HalfSpan >= 2 AndAlso cnt2 > HalfSpan
+                cnt2 -= HalfSpan : HalfSpan = CInt(Math.Floor(HalfSpan / 2))
             Loop
-            cnt2 += LMixxer
+            cnt2 += HalfSpan
         Next
         cnt3 = 1
         Do While cnt3 < FFT_NumPoints_1rel
             cnt4 = cnt3 * 2
             ' Direction -1 gives a negative twiddle angle.
             cnt1 = Math.PI / (Direction * cnt3)
-            UMixValue.Real = Math.Cos(cnt1) : UMixValue.Imag = Math.Sin(cnt1)
-            LMixValue.Real = 1 : LMixValue.Imag = 0
-            For LMixxer = 1 To cnt3
-                For loopcntr = LMixxer To FFT_NumPoints_1rel Step cnt4
+            TwiddleStep.Real = Math.Cos(cnt1) : TwiddleStep.Imag = Math.Sin(cnt1)
+            Twiddle.Real = 1 : Twiddle.Imag = 0
+            For HalfSpan = 1 To cnt3
+                For loopcntr = HalfSpan To FFT_NumPoints_1rel Step cnt4
                     cnt2 = (loopcntr + cnt3)
-                    FancyMath(Data(loopcntr), Data(cnt2), LMixValue)
+                    Butterfly(Data(loopcntr), Data(cnt2), Twiddle)
                 Next
-                LMixValue = CplxMultiply(LMixValue, UMixValue)
+                Twiddle = CplxMultiply(Twiddle, TwiddleStep)
             Next
             cnt3 = cnt4
         Loop
@@ -242,9 +242,9 @@ Class DTF_Transform
     ''' Butterfly: Num1 = a + w*b and Num2 = a - w*b. Num2 is written first because it needs the
     ''' original Num1.
     ''' </summary>
-    Private Sub FancyMath(ByRef Num1 As Complex, ByRef Num2 As Complex, ByVal MixValue As Complex)
+    Private Sub Butterfly(ByRef Num1 As Complex, ByRef Num2 As Complex, ByVal Twiddle As Complex)
         Dim TempNumber As New Complex
-        TempNumber = CplxMultiply(MixValue, Num2)
+        TempNumber = CplxMultiply(Twiddle, Num2)
         Num2.Real = Num1.Real - TempNumber.Real
         Num2.Imag = Num1.Imag - TempNumber.Imag
         Num1.Real = Num1.Real + TempNumber.Real

@@ -1288,22 +1288,22 @@ Friend Class GraphWind
 
     Private Sub SetLimits()
 
-        Dim Value1, Value2 As Boolean
+        Dim Drawn, Passed As Boolean
         ' DrawLimits must come first. It rebuilds LActive, which CheckTraceLimits tests against,
         ' and on failure it clears LState so no stale limit is tested.
-        Value1 = DrawLimits()
-        Value2 = CheckTraceLimits()
+        Drawn = DrawLimits()
+        Passed = CheckTraceLimits()
 
         'Write the annotation Table
         'Write main annotation
         Pesgo1.PeAnnotation.Table.Working = 1
         ' Tables 1 (limit info) and 2 (pass/fail banner) show only when at least one limit was
         ' drawn.
-        Pesgo1.PeAnnotation.Table.Show = Value1 'chg
+        Pesgo1.PeAnnotation.Table.Show = Drawn 'chg
         Pesgo1.PeAnnotation.Table.Working = 2
-        Pesgo1.PeAnnotation.Table.Show = Value1
-        If Value1 Then
-            If Not Value2 Then
+        Pesgo1.PeAnnotation.Table.Show = Drawn
+        If Drawn Then
+            If Not Passed Then
                 Pesgo1.PeAnnotation.Table.ForeColor = Color.Red
                 Pesgo1.PeAnnotation.Table.Text(0, 0) = "LIMIT TEST FAILED"
             Else
@@ -1652,7 +1652,7 @@ Friend Class GraphWind
         'Objectives - for given trace, run it against the limit, marking
         'points that fail
         'save makered in one pass mode to avoid point by point activate 
-        Dim LeftB, LeftA, LeftY, RightY, PointX, PointY, InterpY As Double
+        Dim LowX, LowY, HighY, HighX, PointX, PointY, InterpY As Double
         Dim A, PointNum, i, j As Integer
         Dim N As Integer
         Dim LeftX, RightX As Double
@@ -1698,13 +1698,13 @@ Friend Class GraphWind
                 ElseIf PointX < G_Options.LActive(LimitNum).X(i) Then
                     'Interpolate between this point and the
                     'last one
-                    LeftB = G_Options.LActive(LimitNum).X(i - 1)
+                    LowX = G_Options.LActive(LimitNum).X(i - 1)
                     ' The point lies between vertex i-1 and vertex i. It is tested against the
                     ' limit Y interpolated at its X.
-                    LeftA = G_Options.LActive(LimitNum).Y(i - 1)
-                    RightY = G_Options.LActive(LimitNum).X(i)
-                    LeftY = G_Options.LActive(LimitNum).Y(i)
-                    InterpY = Convert.Interp(PointX, LeftB, RightY, LeftA, LeftY)
+                    LowY = G_Options.LActive(LimitNum).Y(i - 1)
+                    HighX = G_Options.LActive(LimitNum).X(i)
+                    HighY = G_Options.LActive(LimitNum).Y(i)
+                    InterpY = Convert.Interp(PointX, LowX, HighX, LowY, HighY)
                     LineOK = Compare(PointY, InterpY, LimitNum)
                     If LineOK Then
                         'Mark the point as red
@@ -2758,7 +2758,7 @@ Friend Class GraphWind
     Private Sub DragAcrossBorders(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragEnter
 
         Dim i As Integer = 0
-        Dim VacBool As Boolean = False
+        Dim HasFreeSlot As Boolean = False
 
         Select Case MainForm.DragType
             Case 0, 1  'Upper\lower limit
@@ -2783,11 +2783,11 @@ Friend Class GraphWind
                     ' Another window accepts a marker only if it has a free marker slot.
                     For i = 0 To 5
                         If G_Options.MState(i) = False Then
-                            VacBool = True
+                            HasFreeSlot = True
                             Exit For
                         End If
                     Next
-                    If VacBool = False Then
+                    If HasFreeSlot = False Then
                         e.Effect = DragDropEffects.None
                         Me.Cursor = MyNoCursor
                     Else
@@ -2840,10 +2840,10 @@ Friend Class GraphWind
         Dim x As Double
         Dim LineCount, LimitCase As Integer
         Dim NewY As Double
-        Dim Ptype1, Ptype2 As Integer
+        Dim Slot, FreeSlot As Integer
 
         x = 0.0 : NewY = 0.0
-        LineCount = 0 : Ptype1 = 0 : Ptype2 = 0
+        LineCount = 0 : Slot = 0 : FreeSlot = 0
 
         ' The drag always starts in the active child, so that window is taken as the source.
         Source = CType(MainForm.ActiveMdiChild, GraphWind)
@@ -2876,22 +2876,22 @@ Friend Class GraphWind
                     If G_Options.MState(MainForm.DragNum) = False Then
                         ' The marker keeps its slot number if that slot is free here. Otherwise it
                         ' takes the first free slot, which DragEnter guaranteed exists.
-                        Ptype2 = MainForm.DragNum
+                        FreeSlot = MainForm.DragNum
                     Else
-                        For Ptype1 = 0 To 5
-                            If Not G_Options.MState(Ptype1) Then
-                                Ptype2 = Ptype1
+                        For Slot = 0 To 5
+                            If Not G_Options.MState(Slot) Then
+                                FreeSlot = Slot
                                 Exit For
                             End If
                         Next
                     End If
-                    G_Options.MLabel(Ptype2) = Source.G_Options.MLabel(MainForm.DragNum)
-                    G_Options.MType(Ptype2) = Source.G_Options.MType(MainForm.DragNum)
-                    G_Options.MFreq(Ptype2) = x
-                    G_Options.MDelta(Ptype2) = Source.G_Options.MDelta(MainForm.DragNum)
+                    G_Options.MLabel(FreeSlot) = Source.G_Options.MLabel(MainForm.DragNum)
+                    G_Options.MType(FreeSlot) = Source.G_Options.MType(MainForm.DragNum)
+                    G_Options.MFreq(FreeSlot) = x
+                    G_Options.MDelta(FreeSlot) = Source.G_Options.MDelta(MainForm.DragNum)
                     ' The copied marker ends up with no delta reference.
-                    G_Options.MDelta(Ptype2) = 0
-                    G_Options.MState(Ptype2) = True
+                    G_Options.MDelta(FreeSlot) = 0
+                    G_Options.MState(FreeSlot) = True
                 End If
 
             Case 3 '3 = trace cursor
@@ -3206,15 +3206,15 @@ Friend Class GraphWind
         Dim j, SortedIndex As Integer
         Dim Found As Boolean
         Dim PermanentNum_Points As Integer
-        Dim Working_B(), Working_P() As Boolean
+        Dim WorkingFake(), WorkingYrel() As Boolean
 
         'Reset limit testing vars to new point value
         PermanentNum_Points = G_Options.LStored(LineCount).NumPoints
 
         ReDim WorkingX(PermanentNum_Points)
         ReDim WorkingY(PermanentNum_Points)
-        ReDim Working_B(PermanentNum_Points)
-        ReDim Working_P(PermanentNum_Points)
+        ReDim WorkingFake(PermanentNum_Points)
+        ReDim WorkingYrel(PermanentNum_Points)
 
         'Throw away all undeleted points and restore them at end of pass
         PermanentX = G_Options.LStored(LineCount).X(MovedIndex)
@@ -3228,8 +3228,8 @@ Friend Class GraphWind
                     'Insert the moved point at the sort index
                     WorkingX(SortedIndex) = PermanentX
                     WorkingY(SortedIndex) = G_Options.LStored(LineCount).Y(MovedIndex)
-                    Working_B(SortedIndex) = G_Options.LStored(LineCount).FakePt(MovedIndex)
-                    Working_P(SortedIndex) = G_Options.LStored(LineCount).Yrel(MovedIndex)
+                    WorkingFake(SortedIndex) = G_Options.LStored(LineCount).FakePt(MovedIndex)
+                    WorkingYrel(SortedIndex) = G_Options.LStored(LineCount).Yrel(MovedIndex)
 
                     SortedIndex += 1
                     Found = True
@@ -3237,8 +3237,8 @@ Friend Class GraphWind
 
                 WorkingX(SortedIndex) = G_Options.LStored(LineCount).X(j)
                 WorkingY(SortedIndex) = G_Options.LStored(LineCount).Y(j)
-                Working_B(SortedIndex) = G_Options.LStored(LineCount).FakePt(j)
-                Working_P(SortedIndex) = G_Options.LStored(LineCount).Yrel(j)
+                WorkingFake(SortedIndex) = G_Options.LStored(LineCount).FakePt(j)
+                WorkingYrel(SortedIndex) = G_Options.LStored(LineCount).Yrel(j)
                 SortedIndex += 1
             End If
         Next
@@ -3249,16 +3249,16 @@ Friend Class GraphWind
             ' already filled indices 0..NumPoints-1.
             WorkingX(PermanentNum_Points) = PermanentX
             WorkingY(PermanentNum_Points) = G_Options.LStored(LineCount).Y(MovedIndex)
-            Working_B(PermanentNum_Points) = G_Options.LStored(LineCount).FakePt(MovedIndex)
-            Working_P(PermanentNum_Points) = G_Options.LStored(LineCount).Yrel(MovedIndex)
+            WorkingFake(PermanentNum_Points) = G_Options.LStored(LineCount).FakePt(MovedIndex)
+            WorkingYrel(PermanentNum_Points) = G_Options.LStored(LineCount).Yrel(MovedIndex)
         End If
 
         'Now put the sort list back where it belongs
         For j = 0 To PermanentNum_Points
             G_Options.LStored(LineCount).X(j) = WorkingX(j)
             G_Options.LStored(LineCount).Y(j) = WorkingY(j)
-            G_Options.LStored(LineCount).FakePt(j) = Working_B(j)
-            G_Options.LStored(LineCount).Yrel(j) = Working_P(j)
+            G_Options.LStored(LineCount).FakePt(j) = WorkingFake(j)
+            G_Options.LStored(LineCount).Yrel(j) = WorkingYrel(j)
         Next j
 
     End Sub

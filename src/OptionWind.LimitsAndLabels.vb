@@ -40,14 +40,14 @@ Partial Class OptionWind
 
     End Sub
 
-    Private Sub DeltaVal(ByVal W1 As Integer, ByVal Selected As Integer)
+    Private Sub DeltaVal(ByVal MarkerNum As Integer, ByVal Selected As Integer)
         Select Case Selected
             Case 0
 
             Case 1, 2, 3, 4, 5, 6
-                ' The delta marker W1 and its reference marker (Selected, 1 to 6) are both forced
+                ' The delta marker MarkerNum and its reference marker (Selected, 1 to 6) are both forced
                 ' visible. Each Checked change raises that marker's visibility handler.
-                Dim DeltaCheck As CheckBox = DirectCast(MarkerGroupBox.Controls("VisCheckM" & CStr(W1)), CheckBox)
+                Dim DeltaCheck As CheckBox = DirectCast(MarkerGroupBox.Controls("VisCheckM" & CStr(MarkerNum)), CheckBox)
                 Dim RefCheck As CheckBox = DirectCast(MarkerGroupBox.Controls("VisCheckM" & CStr(Selected)), CheckBox)
 
                 DeltaCheck.Checked = True
@@ -56,8 +56,8 @@ Partial Class OptionWind
             Case Else
                 ' An out-of-range index resets both the stored delta and the combo box to 0. The
                 ' Validated handler then finds them equal and does not call DeltaVal again.
-                O_Options.MDelta(W1 - 1) = 0
-                Dim DeltaCheck As ComboBox = DirectCast(MarkerGroupBox.Controls("DeltaBoxM" & CStr(W1)), ComboBox)
+                O_Options.MDelta(MarkerNum - 1) = 0
+                Dim DeltaCheck As ComboBox = DirectCast(MarkerGroupBox.Controls("DeltaBoxM" & CStr(MarkerNum)), ComboBox)
                 DeltaCheck.SelectedIndex = 0
                 MsgBox("Error 3120. Invalid setting", MsgBoxStyle.Exclamation)
 
@@ -375,11 +375,11 @@ Partial Class OptionWind
         Loading = False
     End Sub
 
-    Private Sub XVal(ByVal W1 As Integer)
-        Dim LBox As TextBox = DirectCast(LimitPointGroupBox.Controls("LimX" & CStr(W1)), TextBox)
-        Dim LCheck As CheckBox = DirectCast(LimitPointGroupBox.Controls("LimEN" & CStr(W1)), CheckBox)
+    Private Sub XVal(ByVal Row As Integer)
+        Dim LBox As TextBox = DirectCast(LimitPointGroupBox.Controls("LimX" & CStr(Row)), TextBox)
+        Dim LCheck As CheckBox = DirectCast(LimitPointGroupBox.Controls("LimEN" & CStr(Row)), CheckBox)
         Dim TempDouble As Double = 0
-        Dim Point As Integer = WhatIndex(LimitPage, W1 - 1)
+        Dim Point As Integer = WhatIndex(LimitPage, Row - 1)
 
         LBox.Modified = False
 
@@ -442,12 +442,12 @@ Partial Class OptionWind
         If LimX5.Modified Then XVal(5)
     End Sub
 
-    Private Sub YVal(ByVal W1 As Integer)
-        Dim LBox As TextBox = DirectCast(LimitPointGroupBox.Controls("LimY" & CStr(W1)), TextBox)
-        Dim LCheck As CheckBox = DirectCast(LimitPointGroupBox.Controls("LimEN" & CStr(W1)), CheckBox)
-        Dim TempSing As Double = 0
-        Dim Point As Integer = WhatIndex(LimitPage, W1 - 1)
-        Dim Single2 As Double = 0
+    Private Sub YVal(ByVal Row As Integer)
+        Dim LBox As TextBox = DirectCast(LimitPointGroupBox.Controls("LimY" & CStr(Row)), TextBox)
+        Dim LCheck As CheckBox = DirectCast(LimitPointGroupBox.Controls("LimEN" & CStr(Row)), CheckBox)
+        Dim Value As Double = 0
+        Dim Point As Integer = WhatIndex(LimitPage, Row - 1)
+        Dim DisplayValue As Double = 0
 
         LBox.Modified = False
 
@@ -459,9 +459,9 @@ Partial Class OptionWind
             LCheck.Checked = False
         Else
             Try
-                TempSing = Double.Parse(LBox.Text, Globalization.NumberStyles.Any)
+                Value = Double.Parse(LBox.Text, Globalization.NumberStyles.Any)
 
-                If TempSing < -500 Then
+                If Value < -500 Then
                     MsgBox("Value must be greater than " & CStr(-500) & " dBm", MsgBoxStyle.Exclamation)
                     Throw New Exception("Value out of range")
                 End If
@@ -470,25 +470,25 @@ Partial Class OptionWind
                 ' conventional form for general use, so they are converted back into raw dbm
                 ' before ansy use as indeces into the raw linear data
                 If YlimDisplayUnits.Checked = True Then 'is in converted form for display only
-                    TempSing = U1toU2(TempSing, O_Options.Units, O_Options.RawDataUnits)
+                    Value = U1toU2(Value, O_Options.Units, O_Options.RawDataUnits)
                 Else 'is in raw power grade  m units form
-                    TempSing = U1toU2(TempSing, O_Options.RawDataUnits, O_Options.RawDataUnits)
+                    Value = U1toU2(Value, O_Options.RawDataUnits, O_Options.RawDataUnits)
                 End If
                 ' A converted result below -998 would match the empty-point marker, so a warning
                 ' is shown.
-                If TempSing < -998.0 Then
+                If Value < -998.0 Then
                     MsgBox("Error 3130. Unit conversion error!", MsgBoxStyle.Exclamation)
                 End If
 
-                O_Limit(LimitIndex).Y(Point) = TempSing
+                O_Limit(LimitIndex).Y(Point) = Value
 
                 ' the value put into the text box is the raw m or the display c value
                 ' which ever is selected for display, NOT just the value converted for display above
                 If YlimDisplayUnits.Checked = True Then
-                    Single2 = U1toU2(TempSing, O_Options.RawDataUnits, O_Options.Units)
-                    LBox.Text = Single2.ToString("G")
+                    DisplayValue = U1toU2(Value, O_Options.RawDataUnits, O_Options.Units)
+                    LBox.Text = DisplayValue.ToString("G")
                 Else
-                    LBox.Text = TempSing.ToString("G")
+                    LBox.Text = Value.ToString("G")
                 End If
 
             Catch ex As Exception

@@ -12,7 +12,7 @@ Partial Friend Class OptionWind
     Friend Sub OpenFromGraphWind(ByVal WhichTab As String, ByRef Legends() As String, ByRef Offsets() As Double)
         Dim GraphWind As GraphWind = MainForm.ActiveMdiChild
         Dim CurrentTrace As Integer = 0
-        Dim NumTraces As Integer = 0
+        Dim MarkerNum As Integer = 0
 
         Loading = True
         ' The dialog edits its own copy of the offsets; only OK hands it back to the caller.
@@ -160,12 +160,12 @@ Partial Friend Class OptionWind
 
             ' Marker controls are found by name, so FreqBoxM1 to FreqBoxM6 and the other names
             ' must exist. A missing name returns Nothing and fails at the .Text or cast.
-            For NumTraces = 0 To 5
-                MarkerGroupBox.Controls.Item("FreqBoxM" & NumTraces + 1).Text = .MFreq(NumTraces).ToString("G")
-                CType(MarkerGroupBox.Controls.Item("TypeBoxM" & NumTraces + 1), ComboBox).SelectedIndex = .MType(NumTraces)
-                CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & NumTraces + 1), ComboBox).SelectedIndex = .MDelta(NumTraces)
-                CType(MarkerGroupBox.Controls.Item("VisCheckM" & NumTraces + 1), CheckBox).Checked = .MState(NumTraces)
-            Next NumTraces
+            For MarkerNum = 0 To 5
+                MarkerGroupBox.Controls.Item("FreqBoxM" & MarkerNum + 1).Text = .MFreq(MarkerNum).ToString("G")
+                CType(MarkerGroupBox.Controls.Item("TypeBoxM" & MarkerNum + 1), ComboBox).SelectedIndex = .MType(MarkerNum)
+                CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & MarkerNum + 1), ComboBox).SelectedIndex = .MDelta(MarkerNum)
+                CType(MarkerGroupBox.Controls.Item("VisCheckM" & MarkerNum + 1), CheckBox).Checked = .MState(MarkerNum)
+            Next MarkerNum
 
             Dim OldRLimitName As String = ""
 
@@ -369,7 +369,7 @@ Partial Friend Class OptionWind
         TempString = Nothing
         Dim I As Integer
         Dim ReturnValue As Boolean
-        Dim Delimeters As Char() = New Char() {","}
+        Dim Delimiters As Char() = New Char() {","}
 
         LineNumber = 0
 
@@ -432,7 +432,7 @@ Partial Friend Class OptionWind
                 LineNumber += 1
                 ' Lines of three characters or fewer, such as blank lines, are skipped.
                 If Ln.Length > 3 Then
-                    TempString = Ln.Split(Delimeters)
+                    TempString = Ln.Split(Delimiters)
                     PredefLimitList.Items.Add(TempString(0))                ' Type Name
 
                     If IsNothing(LimitMask(MaskNumber)) Then
@@ -473,7 +473,7 @@ Partial Friend Class OptionWind
                             TempString = Nothing
                             Ln = TypeFile.ReadLine()
                             LineNumber += 1
-                            TempString = Ln.Split(Delimeters)
+                            TempString = Ln.Split(Delimiters)
                             LimitMask(MaskNumber).X(I) = CDbl(TempString(2)) / 1000000.0  ' Stop  X       
                             LimitMask(MaskNumber).Y(I) = CDbl(TempString(3))              ' Stop  Y
                             LimitMask(MaskNumber).Unit(I) = TempString(4)                 ' Units
@@ -571,7 +571,7 @@ Partial Friend Class OptionWind
     Private Sub FormCleanup(ByRef Legends() As String)
 
         Dim I, LineNum As Integer
-        Dim DefinesNames As Boolean = False
+        Dim AlreadySorted As Boolean = False
         Dim LegendLine As String = ""
         Dim LfNum As Integer
 
@@ -590,8 +590,8 @@ Partial Friend Class OptionWind
                 ' being adjacent.
                 If .LState(LineNum) Then
                     CompactCount(LineNum)
-                    DefinesNames = SortPoints(LineNum)
-                    TriplePoint(LineNum, DefinesNames)
+                    AlreadySorted = SortPoints(LineNum)
+                    TriplePoint(LineNum, AlreadySorted)
                 End If
             Next LineNum
 
@@ -741,21 +741,21 @@ Partial Friend Class OptionWind
     Private Function SortPoints(ByVal LineNum As Integer) As Boolean
 
         Dim CustomNumPoints As Integer = O_Limit(LineNum).NumPoints
-        Dim DefinesNames As Boolean = True
+        Dim AlreadySorted As Boolean = True
         Dim OldX(CustomNumPoints), OldY(CustomNumPoints), NewX(CustomNumPoints), NewY(CustomNumPoints) As Double
         Dim OldRel(CustomNumPoints), NewRel(CustomNumPoints) As Boolean
-        Dim GoodCoords As New Collection
+        Dim Placed As New Collection
         Dim LowestNum, I, K As Integer
         Dim LowestValue As Double
 
         If CustomNumPoints = 0 Then Return True
 
-        ' DefinesNames is True when X never decreases. In that case the arrays are left untouched.
+        ' AlreadySorted is True when X never decreases. In that case the arrays are left untouched.
         For I = 1 To CustomNumPoints
-            If O_Limit(LineNum).X(I) < O_Limit(LineNum).X(I - 1) Then DefinesNames = False : Exit For
+            If O_Limit(LineNum).X(I) < O_Limit(LineNum).X(I - 1) Then AlreadySorted = False : Exit For
         Next I
 
-        If Not DefinesNames Then
+        If Not AlreadySorted Then
 
             For I = 0 To CustomNumPoints
                 OldX(I) = O_Limit(LineNum).X(I)
@@ -764,12 +764,12 @@ Partial Friend Class OptionWind
             Next I
 
             ' This is a selection sort that moves X, Y and Yrel together. The test is a strict
-            ' less-than, so points with equal X keep their original order. GoodCoords holds, keyed
+            ' less-than, so points with equal X keep their original order. Placed holds, keyed
             ' by index text, the indices already placed.
             For K = 0 To CustomNumPoints
 
                 I = 0
-                Do While GoodCoords.Contains(I.ToString)
+                Do While Placed.Contains(I.ToString)
                     I += 1
                 Loop
 
@@ -777,7 +777,7 @@ Partial Friend Class OptionWind
                 LowestNum = I
 
                 For I = LowestNum + 1 To CustomNumPoints
-                    If Not GoodCoords.Contains(I.ToString) Then
+                    If Not Placed.Contains(I.ToString) Then
                         If OldX(I) < LowestValue Then LowestValue = OldX(I) : LowestNum = I
                     End If
                 Next I
@@ -786,7 +786,7 @@ Partial Friend Class OptionWind
                 NewY(K) = OldY(LowestNum)
                 NewRel(K) = OldRel(LowestNum)
 
-                GoodCoords.Add(LowestNum, LowestNum.ToString)
+                Placed.Add(LowestNum, LowestNum.ToString)
             Next K
 
             For I = 0 To CustomNumPoints
@@ -799,7 +799,7 @@ Partial Friend Class OptionWind
 
         End If
 
-        Return DefinesNames
+        Return AlreadySorted
 
     End Function
 
@@ -818,17 +818,17 @@ Partial Friend Class OptionWind
 
                 MiniMax(LineNum, CurrentPoint, BlockEnd, Ymin, Ymax)
 
-                ' When one block covers the whole line, every point shares one X, so CaseB handles
+                ' When one block covers the whole line, every point shares one X, so MakeFlatLimit handles
                 ' it and the walk stops.
                 If CurrentPoint = 0 AndAlso BlockEnd = O_Limit(LineNum).NumPoints Then
-                    CaseB(LineNum, Ymin, Ymax)
+                    MakeFlatLimit(LineNum, Ymin, Ymax)
                     Exit Do
                 End If
 
                 If Ymin = Ymax Then
-                    CaseC(LineNum, CurrentPoint, BlockEnd, Ymin)
+                    MergeToOnePoint(LineNum, CurrentPoint, BlockEnd, Ymin)
                 Else
-                    CaseOther(LineNum, CurrentPoint, BlockEnd, Ymin, Ymax)
+                    MergeToTwoPoints(LineNum, CurrentPoint, BlockEnd, Ymin, Ymax)
                 End If
                 ' The loop condition reads NumPoints again on every pass, because the merge cases
                 ' and ReCompact run before it.

@@ -1,13 +1,13 @@
 Partial Friend Class OptionWind
 	Inherits System.Windows.Forms.Form
 
-	Private Sub CaseB(ByVal LineNum As Integer, ByVal Ymin As Double, ByVal Ymax As Double)
-		Dim flag As Double
+	Private Sub MakeFlatLimit(ByVal LineNum As Integer, ByVal Ymin As Double, ByVal Ymax As Double)
+		Dim Level As Double
 
-		flag = Nothing
-		If (LineNum = 0) Then flag = Ymin Else flag = Ymax
+		Level = Nothing
+		If (LineNum = 0) Then Level = Ymin Else Level = Ymax
 		O_Limit(LineNum).NumPoints = 0
-		O_Limit(LineNum).Y(0) = flag
+		O_Limit(LineNum).Y(0) = Level
 		O_Limit(LineNum).Yrel(0) = False
 		CopyClass(O_Limit(LineNum), O_Limit(LineNum), False)
 
@@ -16,7 +16,7 @@ Partial Friend Class OptionWind
 	''' Keeps the point at BlockStart, with its X unchanged and the new Y. The rest of the block is
 	''' cleared to the empty markers.
 	''' </summary>
-	Private Sub CaseC(ByVal LineNum As Integer, ByVal BlockStart As Integer, ByVal BlockEnd As Integer, ByVal Y As Double)
+	Private Sub MergeToOnePoint(ByVal LineNum As Integer, ByVal BlockStart As Integer, ByVal BlockEnd As Integer, ByVal Y As Double)
 		Dim i As Integer
 		O_Limit(LineNum).Yrel(BlockStart) = False
 		O_Limit(LineNum).Y(BlockStart) = Y
@@ -30,7 +30,7 @@ Partial Friend Class OptionWind
 	''' The first two points of the block take Ymin and Ymax. The remaining points up to BlockEnd
 	''' are cleared.
 	''' </summary>
-	Private Sub CaseOther(ByVal LineNum As Integer, ByVal BlockStart As Integer, ByVal BlockEnd As Integer, ByVal Ymin As Double, ByVal Ymax As Double)
+	Private Sub MergeToTwoPoints(ByVal LineNum As Integer, ByVal BlockStart As Integer, ByVal BlockEnd As Integer, ByVal Ymin As Double, ByVal Ymax As Double)
 		Dim i As Integer
 		O_Limit(LineNum).Yrel(BlockStart) = False
 		O_Limit(LineNum).Yrel(BlockStart + 1) = False
@@ -76,17 +76,17 @@ Partial Friend Class OptionWind
 	''' line is marked Custom instead of failing the dialog.
 	''' </summary>
 	Private Sub LoadCustoms()
-		Dim W1 As Integer
-		W1 = Nothing
-		For W1 = 0 To 1
-			If (O_Limit(W1).Custom = False) Then
+		Dim LineNum As Integer
+		LineNum = Nothing
+		For LineNum = 0 To 1
+			If (O_Limit(LineNum).Custom = False) Then
 				Try
-					LoadLimit(O_Limit(W1), O_Limit(W1).Name, O_Limit(W1).RefX, O_Limit(W1).RefY, True)
+					LoadLimit(O_Limit(LineNum), O_Limit(LineNum).Name, O_Limit(LineNum).RefX, O_Limit(LineNum).RefY, True)
 				Catch TmpErr As Exception
-					O_Limit(W1).Custom = True
+					O_Limit(LineNum).Custom = True
 				End Try
 			End If
-		Next W1
+		Next LineNum
 	End Sub
 
 	Private Sub LoadEnValid(ByVal LineNum As Integer)
@@ -248,38 +248,38 @@ Partial Friend Class OptionWind
 	End Sub
 
 	Private Sub XminvalBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles XminvalBox.Validated
-		Dim TmpRND As Double
-		TmpRND = Nothing
+		Dim Value As Double
+		Value = Nothing
 		Try
-			TmpRND = Double.Parse(XminvalBox.Text, Globalization.NumberStyles.Any)
-			TmpRND = FreqRound(TmpRND)
+			Value = Double.Parse(XminvalBox.Text, Globalization.NumberStyles.Any)
+			Value = FreqRound(Value)
 			' The Throw sends control to the Catch. That restores the last accepted value, just as
 			' a failed parse does.
-			If (TmpRND < 0) Then
+			If (Value < 0) Then
 				MsgBox("Error 3030. Can't enter a negative value!", MsgBoxStyle.Exclamation)
 				Throw New System.Exception("Value must be greater than 0")
 			End If
-			XminvalBox.Text = TmpRND.ToString("G")
-			O_Options.Xmin = TmpRND
+			XminvalBox.Text = Value.ToString("G")
+			O_Options.Xmin = Value
 		Catch tmpErr As Exception
 			XminvalBox.Text = O_Options.Xmin.ToString("G")
 		End Try
 	End Sub
 
 	Private Sub XmaxvalBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles XmaxvalBox.Validated
-		Dim TmpRND As Double
-		TmpRND = Nothing
+		Dim Value As Double
+		Value = Nothing
 		Try
-			TmpRND = Double.Parse(XmaxvalBox.Text, Globalization.NumberStyles.Any)
-			TmpRND = FreqRound(TmpRND)
-			If (TmpRND < 0) Then
+			Value = Double.Parse(XmaxvalBox.Text, Globalization.NumberStyles.Any)
+			Value = FreqRound(Value)
+			If (Value < 0) Then
 				MsgBox("Error 3040. Can't enter a negative value!", MsgBoxStyle.Exclamation)
 				Throw New System.Exception("Value must be greater than 0")
 			End If
 			' A maximum between 0 and 0.01 is raised to 0.01.
-			If (TmpRND < 0.01) Then TmpRND = 0.01
-			XmaxvalBox.Text = TmpRND.ToString("G")
-			O_Options.Xmax = TmpRND
+			If (Value < 0.01) Then Value = 0.01
+			XmaxvalBox.Text = Value.ToString("G")
+			O_Options.Xmax = Value
 		Catch tmpErr As Exception
 			XmaxvalBox.Text = O_Options.Xmax.ToString("G")
 		End Try
@@ -290,19 +290,19 @@ Partial Friend Class OptionWind
 	End Sub
 
 	Private Sub YminvalBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles YminvalBox.Validated
-		Dim TmpRND As Double
-		TmpRND = Nothing
+		Dim Value As Double
+		Value = Nothing
 		Try
 
 			' Converts from the current units to the same units. A result below -998 is treated as
 			' a failed conversion and the old value is restored.
-			TmpRND = U1toU2(Double.Parse(YminvalBox.Text, Globalization.NumberStyles.Any), O_Options.Units, O_Options.Units, 0, 0)
-			If (TmpRND < -998) Then
+			Value = U1toU2(Double.Parse(YminvalBox.Text, Globalization.NumberStyles.Any), O_Options.Units, O_Options.Units, 0, 0)
+			If (Value < -998) Then
 				MsgBox("Error 3050. Unit conversion error!", MsgBoxStyle.OkOnly)
 				Throw New System.Exception("Bad units setting!")
 			End If
-			YminvalBox.Text = TmpRND.ToString("G")
-			O_Options.Ymin = TmpRND
+			YminvalBox.Text = Value.ToString("G")
+			O_Options.Ymin = Value
 
 		Catch tmpErr As Exception
 			YminvalBox.Text = O_Options.Ymin.ToString("G")
@@ -311,17 +311,17 @@ Partial Friend Class OptionWind
 	End Sub
 
 	Private Sub YmaxvalBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles YmaxvalBox.Validated
-		Dim TmpRND As Double
-		TmpRND = Nothing
+		Dim Value As Double
+		Value = Nothing
 		Try
 
-			TmpRND = U1toU2(Double.Parse(YmaxvalBox.Text, Globalization.NumberStyles.Any), O_Options.Units, O_Options.Units, 0, 0)
-			If TmpRND < -998 Then
+			Value = U1toU2(Double.Parse(YmaxvalBox.Text, Globalization.NumberStyles.Any), O_Options.Units, O_Options.Units, 0, 0)
+			If Value < -998 Then
 				MsgBox("Error 3060. Unit conversion error!", MsgBoxStyle.OkOnly)
 				Throw New System.Exception("Bad units setting!")
 			End If
-			YmaxvalBox.Text = TmpRND.ToString("G")
-			O_Options.Ymax = TmpRND
+			YmaxvalBox.Text = Value.ToString("G")
+			O_Options.Ymax = Value
 
 		Catch tmpErr As Exception
 			YmaxvalBox.Text = O_Options.Ymax.ToString("G")
@@ -355,19 +355,19 @@ Partial Friend Class OptionWind
 	End Sub
 
 	Private Sub OffsetBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles OffsetBox.Validated
-		Dim TmpRND As Double
-		TmpRND = Nothing
+		Dim Value As Double
+		Value = Nothing
 		Try
-			TmpRND = Double.Parse(OffsetBox.Text, Globalization.NumberStyles.Any)
-			TmpRND = RoundFloat(TmpRND)
+			Value = Double.Parse(OffsetBox.Text, Globalization.NumberStyles.Any)
+			Value = RoundFloat(Value)
 			' The limit of ±100 is checked after rounding. The offset is stored for the active
 			' trace only.
-			If (Math.Abs(TmpRND) > 100) Then
+			If (Math.Abs(Value) > 100) Then
 				MsgBox("Error 3070. Offsets must be between -100 and +100", MsgBoxStyle.Exclamation)
 				Throw New System.Exception("Value out of range")
 			End If
-			OffsetBox.Text = TmpRND.ToString("G")
-			Local_Offsets(O_Options.ActiveTraceNum) = TmpRND
+			OffsetBox.Text = Value.ToString("G")
+			Local_Offsets(O_Options.ActiveTraceNum) = Value
 		Catch tmpErr As Exception
 			OffsetBox.Text = Local_Offsets(O_Options.ActiveTraceNum).ToString("G")
 		End Try
@@ -393,11 +393,11 @@ Partial Friend Class OptionWind
 		k = Nothing
 		Dim TmpExp As Integer
 		TmpExp = Nothing
-		Dim ctemp As Integer
-		ctemp = WhatIndex(LimitPage, 0)
+		Dim FirstPoint As Integer
+		FirstPoint = WhatIndex(LimitPage, 0)
 		Dim Ylims(4) As String
-		Dim UpperS As String
-		UpperS = Nothing
+		Dim YUnitsText As String
+		YUnitsText = Nothing
 		Dim TmpErr As Exception
 		TmpErr = Nothing
 		' CheckedChanged fires for both the button being cleared and the one being set. Loading
@@ -474,12 +474,12 @@ Partial Friend Class OptionWind
 						TmpExp = 0
 						ScaleB = 0
 					End If
-					UpperS = ScaleLabel(O_Options.MeasClass, O_Options.MeasID, NewUnits, TmpExp, TmpExp)
+					YUnitsText = ScaleLabel(O_Options.MeasClass, O_Options.MeasID, NewUnits, TmpExp, TmpExp)
 					' Converts only the five limit rows on the current page, from RawDataUnits to
 					' the new units. Empty points stay blank.
 					If (YLimRawUnits.Checked = False) Then 'convert displayed limits
 						k = 0
-						For i = ctemp To ctemp + 4
+						For i = FirstPoint To FirstPoint + 4
 							If (O_Limit(LimitIndex).Y(i) < -998) Then
 								Ylims(k) = ""
 							Else
@@ -499,7 +499,7 @@ Partial Friend Class OptionWind
 					Exit Sub
 				End Try
 				'update labels units
-				Yunits.Text = UpperS
+				Yunits.Text = YUnitsText
 				'update variables
 				O_Options.Units = NewUnits
 				O_Options.Ymax = NewYmax
@@ -599,17 +599,17 @@ Partial Friend Class OptionWind
 		O_Options.MarkDatapoints = MarkPointCheck.Checked
 	End Sub
 
-	Private Sub FreqVal(ByVal W1 As Integer)
+	Private Sub FreqVal(ByVal MarkerNum As Integer)
 		Dim FreqBox As TextBox
 		Dim TmpVal As Double
 		TmpVal = Nothing
-		FreqBox = CType(MarkerGroupBox.Controls.Item("FreqBoxM" & CStr(W1)), TextBox)
+		FreqBox = CType(MarkerGroupBox.Controls.Item("FreqBoxM" & CStr(MarkerNum)), TextBox)
 		Dim Vis As CheckBox
-		Vis = CType(MarkerGroupBox.Controls.Item("VisCheckM" & CStr(W1)), CheckBox)
+		Vis = CType(MarkerGroupBox.Controls.Item("VisCheckM" & CStr(MarkerNum)), CheckBox)
 
 		' An empty box sets the marker frequency to 0 and hides the marker.
 		If (FreqBox.Text = "") Then 'empty, so disable it
-			O_Options.MFreq(W1 - 1) = 0
+			O_Options.MFreq(MarkerNum - 1) = 0
 			FreqBox.Text = "0"
 			Vis.Checked = False
 		Else
@@ -619,18 +619,18 @@ Partial Friend Class OptionWind
 				If TmpVal < 0 Then
 					Throw New System.Exception("Value must be greater than 0!")
 				ElseIf (TmpVal < 0.000001) And (O_Options.Xmin > 0.000001) Then
-					O_Options.MFreq(W1 - 1) = 0
+					O_Options.MFreq(MarkerNum - 1) = 0
 					FreqBox.Text = "0"
 					Vis.Checked = False
 				Else
 					FreqBox.Text = TmpVal.ToString("G")
-					O_Options.MFreq(W1 - 1) = TmpVal
+					O_Options.MFreq(MarkerNum - 1) = TmpVal
 					' Setting Checked raises the matching VisCheckM CheckedChanged handler when
 					' its state changes.
 					Vis.Checked = True
 				End If
 			Catch tmpErr As Exception
-				FreqBox.Text = O_Options.MFreq(W1 - 1).ToString("G")
+				FreqBox.Text = O_Options.MFreq(MarkerNum - 1).ToString("G")
 			End Try
 		End If
 
@@ -684,34 +684,34 @@ Partial Friend Class OptionWind
 	''' <summary>
 	''' Checking a marker with a negative frequency moves it to Xmin. Unchecking it clears its own
 	''' delta. It also clears the delta of any marker whose delta list points at this one, where
-	''' index W1 is this marker and 0 is none.
+	''' index MarkerNum is this marker and 0 is none.
 	''' </summary>
-	Private Sub VisVal(ByVal W1 As Integer, ByVal State As Boolean)
+	Private Sub VisVal(ByVal MarkerNum As Integer, ByVal State As Boolean)
 		Dim FreqBox As TextBox
 		Dim DeltaBox As ComboBox
-		Dim W2 As Integer
-		W2 = Nothing
-		DeltaBox = CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & CStr(W1)), ComboBox)
-		FreqBox = CType(MarkerGroupBox.Controls.Item("FreqBoxM" & CStr(W1)), TextBox)
+		Dim OtherMarker As Integer
+		OtherMarker = Nothing
+		DeltaBox = CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & CStr(MarkerNum)), ComboBox)
+		FreqBox = CType(MarkerGroupBox.Controls.Item("FreqBoxM" & CStr(MarkerNum)), TextBox)
 		Dim Val As Double
 		Val = Double.Parse(FreqBox.Text, Globalization.NumberStyles.Any)
 
 		If State Then
 			If (Val < 0) Then 'if checked and value <0
 				FreqBox.Text = O_Options.Xmin.ToString("G")
-				O_Options.MFreq(W1 - 1) = O_Options.Xmin
+				O_Options.MFreq(MarkerNum - 1) = O_Options.Xmin
 			Else
-				O_Options.MFreq(W1 - 1) = Val
+				O_Options.MFreq(MarkerNum - 1) = Val
 			End If
 		Else
 			DeltaBox.SelectedIndex = 0
-			O_Options.MDelta(W1 - 1) = 0
-			' W2 runs over all six delta lists, DeltaBoxM1 to DeltaBoxM6.
-			For W2 = 0 To 5
-				DeltaBox = CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & CStr(W2 + 1)), ComboBox)
-				If DeltaBox.SelectedIndex = W1 Then
+			O_Options.MDelta(MarkerNum - 1) = 0
+			' OtherMarker runs over all six delta lists, DeltaBoxM1 to DeltaBoxM6.
+			For OtherMarker = 0 To 5
+				DeltaBox = CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & CStr(OtherMarker + 1)), ComboBox)
+				If DeltaBox.SelectedIndex = MarkerNum Then
 					DeltaBox.SelectedIndex = 0
-					O_Options.MDelta(W2) = 0
+					O_Options.MDelta(OtherMarker) = 0
 				End If
 			Next
 		End If
