@@ -67,7 +67,6 @@ Public Class AntennaListEditor
                         Do Until (sr.Peek = -1) ' EOF = -1, an empty file too
                             Line = sr.ReadLine
                             Dim Fields() As String
-                            Fields = Nothing
                             Fields = Line.Split(","c)
                             Dim ii As Integer = 0
                             For Each s As String In Fields

@@ -27,7 +27,7 @@ Class DTF_Transform
         ' FFT size is the next power of two at or above the point count, doubled, so the chirp
         ' convolution does not wrap onto itself. For 401 points, log2 gives 8.65, ceiling 9, plus
         ' 1 is 10, so the size is 1024.
-        Dim LogNumPoints As Integer = CInt(Math.Ceiling(Math.Log10(CDbl(NumPoints_1rel)) _
+        Dim LogNumPoints As Integer = CInt(Math.Ceiling(Math.Log10(NumPoints_1rel) _
                                     / Math.Log10(2))) + 1
         'set up UnitsSlope and UnitsConvert to 0-base and 100% relative cable loss to convert
         UnitsSlope = ((2.0 * DTFSettings.CableLoss) * (DTFSettings.StopDist - DTFSettings.StartDist)) / _
@@ -221,8 +221,8 @@ Class DTF_Transform
         '   (r1 + i1)*(r2 + i2) = r1r2 + i1r2 + r1i2 - i1i2
         '                       = (r1r2 - i1i2) + i(i1r2 + r1i2)
         Dim Output As Complex
-        Output.Real = CDbl((Num1.Real * Num2.Real) - (Num1.Imag * Num2.Imag))
-        Output.Imag = CDbl((Num1.Real * Num2.Imag) + (Num1.Imag * Num2.Real))
+        Output.Real = (Num1.Real * Num2.Real) - (Num1.Imag * Num2.Imag)
+        Output.Imag = (Num1.Real * Num2.Imag) + (Num1.Imag * Num2.Real)
         Return (Output)
     End Function
     Private Function CplxConjugate(ByVal Num1 As Complex) As Complex

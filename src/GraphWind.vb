@@ -1270,8 +1270,8 @@ Friend Class GraphWind
                     NumSpace = ", "
                 End If
 
-                MarkLabel = "M" & CStr(Mnum + 1) & ": (" & Format(ActualX(Mnum), "0.00#######") & NumSpace & Format(ActualY(Mnum), "0.00") & ")"
-                ToWrite = MarkLabel & "  M" & CStr(Mnum + 1) & " - M" & CStr(G_Options.MDelta(Mnum)) & ": (" & Format(DeltaFreq, "0.00#######") & NumSpace & Format(DeltaAmp, "0.00") & ")    "
+                MarkLabel = "M" & Mnum + 1 & ": (" & Format(ActualX(Mnum), "0.00#######") & NumSpace & Format(ActualY(Mnum), "0.00") & ")"
+                ToWrite = MarkLabel & "  M" & Mnum + 1 & " - M" & G_Options.MDelta(Mnum) & ": (" & Format(DeltaFreq, "0.00#######") & NumSpace & Format(DeltaAmp, "0.00") & ")    "
 
                 Pesgo1.PeAnnotation.Table.Working = 0
                 Select Case Mnum
@@ -2357,7 +2357,7 @@ Friend Class GraphWind
         End If
 
         'Assign direct clicks G_Options.MType to "0=normal marker"
-        G_Options.MLabel(Mnum) = "M" & CStr(Mnum + 1)
+        G_Options.MLabel(Mnum) = "M" & Mnum + 1
         G_Options.MType(Mnum) = 0 '= normal 
         G_Options.MFreq(Mnum) = PermFreq
         G_Options.MDelta(Mnum) = 0

@@ -47,8 +47,8 @@ Partial Class OptionWind
             Case 1, 2, 3, 4, 5, 6
                 ' The delta marker MarkerNum and its reference marker (Selected, 1 to 6) are both forced
                 ' visible. Each Checked change raises that marker's visibility handler.
-                Dim DeltaCheck As CheckBox = DirectCast(MarkerGroupBox.Controls("VisCheckM" & CStr(MarkerNum)), CheckBox)
-                Dim RefCheck As CheckBox = DirectCast(MarkerGroupBox.Controls("VisCheckM" & CStr(Selected)), CheckBox)
+                Dim DeltaCheck As CheckBox = DirectCast(MarkerGroupBox.Controls("VisCheckM" & MarkerNum), CheckBox)
+                Dim RefCheck As CheckBox = DirectCast(MarkerGroupBox.Controls("VisCheckM" & Selected), CheckBox)
 
                 DeltaCheck.Checked = True
                 RefCheck.Checked = True
@@ -57,7 +57,7 @@ Partial Class OptionWind
                 ' An out-of-range index resets both the stored delta and the combo box to 0. The
                 ' Validated handler then finds them equal and does not call DeltaVal again.
                 O_Options.MDelta(MarkerNum - 1) = 0
-                Dim DeltaCheck As ComboBox = DirectCast(MarkerGroupBox.Controls("DeltaBoxM" & CStr(MarkerNum)), ComboBox)
+                Dim DeltaCheck As ComboBox = DirectCast(MarkerGroupBox.Controls("DeltaBoxM" & MarkerNum), ComboBox)
                 DeltaCheck.SelectedIndex = 0
                 MsgBox("Error 3120. Invalid setting", MsgBoxStyle.Exclamation)
 
@@ -325,9 +325,9 @@ Partial Class OptionWind
         For I = StartNum To EndNum Step 1
             J = (I + 1) - StartNum
             If O_Limit(LimitIndex).X(I) < -20999 Then
-                DirectCast(LimitPointGroupBox.Controls("LimX" & CStr(J)), TextBox).Text = ""
+                DirectCast(LimitPointGroupBox.Controls("LimX" & J), TextBox).Text = ""
             Else
-                DirectCast(LimitPointGroupBox.Controls("LimX" & CStr(J)), TextBox).Text = O_Limit(LimitIndex).X(I).ToString("G")
+                DirectCast(LimitPointGroupBox.Controls("LimX" & J), TextBox).Text = O_Limit(LimitIndex).X(I).ToString("G")
             End If
         Next
     End Sub
@@ -376,8 +376,8 @@ Partial Class OptionWind
     End Sub
 
     Private Sub XVal(ByVal Row As Integer)
-        Dim LBox As TextBox = DirectCast(LimitPointGroupBox.Controls("LimX" & CStr(Row)), TextBox)
-        Dim LCheck As CheckBox = DirectCast(LimitPointGroupBox.Controls("LimEN" & CStr(Row)), CheckBox)
+        Dim LBox As TextBox = DirectCast(LimitPointGroupBox.Controls("LimX" & Row), TextBox)
+        Dim LCheck As CheckBox = DirectCast(LimitPointGroupBox.Controls("LimEN" & Row), CheckBox)
         Dim TempDouble As Double = 0
         Dim Point As Integer = WhatIndex(LimitPage, Row - 1)
 
@@ -443,8 +443,8 @@ Partial Class OptionWind
     End Sub
 
     Private Sub YVal(ByVal Row As Integer)
-        Dim LBox As TextBox = DirectCast(LimitPointGroupBox.Controls("LimY" & CStr(Row)), TextBox)
-        Dim LCheck As CheckBox = DirectCast(LimitPointGroupBox.Controls("LimEN" & CStr(Row)), CheckBox)
+        Dim LBox As TextBox = DirectCast(LimitPointGroupBox.Controls("LimY" & Row), TextBox)
+        Dim LCheck As CheckBox = DirectCast(LimitPointGroupBox.Controls("LimEN" & Row), CheckBox)
         Dim Value As Double = 0
         Dim Point As Integer = WhatIndex(LimitPage, Row - 1)
         Dim DisplayValue As Double = 0
@@ -462,7 +462,7 @@ Partial Class OptionWind
                 Value = Double.Parse(LBox.Text, Globalization.NumberStyles.Any)
 
                 If Value < -500 Then
-                    MsgBox("Value must be greater than " & CStr(-500) & " dBm", MsgBoxStyle.Exclamation)
+                    MsgBox("Value must be greater than " & -500 & " dBm", MsgBoxStyle.Exclamation)
                     Throw New Exception("Value out of range")
                 End If
 
@@ -610,7 +610,7 @@ Partial Class OptionWind
 
     Private Sub YRel(ByVal BoxNum As Integer, ByVal Checked As Boolean)
         Dim Point As Integer = WhatIndex(LimitPage, BoxNum - 1)
-        Dim LBox As TextBox = DirectCast(LimitPointGroupBox.Controls("LimY" & CStr(BoxNum)), TextBox)
+        Dim LBox As TextBox = DirectCast(LimitPointGroupBox.Controls("LimY" & BoxNum), TextBox)
 
         Call SetCustomWarning(True)
 

@@ -366,7 +366,6 @@ Partial Friend Class OptionWind
 
         Dim MaskNumber As Integer = 0
         FilePath = MainForm.ProgramDataDir & MainForm.MyPCToolDir & "\My Lists\LimitMaskTypeSettings.csv"
-        TempString = Nothing
         Dim I As Integer
         Dim ReturnValue As Boolean
         Dim Delimiters As Char() = New Char() {","}
@@ -427,7 +426,6 @@ Partial Friend Class OptionWind
             Dim Ln As String = TypeFile.ReadLine 'Read header
             LineNumber += 1
             Do
-                TempString = Nothing
                 Ln = TypeFile.ReadLine()
                 LineNumber += 1
                 ' Lines of three characters or fewer, such as blank lines, are skipped.
@@ -470,7 +468,6 @@ Partial Friend Class OptionWind
                         ' to 4. These lines are read inside this loop, so the outer loop never
                         ' sees them as mask lines.
                         For I = 2 To LimitMask(MaskNumber).NumPoints - 1
-                            TempString = Nothing
                             Ln = TypeFile.ReadLine()
                             LineNumber += 1
                             TempString = Ln.Split(Delimiters)
@@ -505,7 +502,7 @@ Partial Friend Class OptionWind
             Dim ErrorMessage As String = ""
             If LineNumber > 0 Then
                 ErrorMessage = "LimitMaskTypeSettings.csv: Error at line: "
-                ErrorMessage = ErrorMessage & CStr(LineNumber)
+                ErrorMessage = ErrorMessage & LineNumber
                 MessageBox.Show(ErrorMessage)
             Else
                 ErrorMessage = "LimitMaskTypeSettings.csv: Error reading the file. "

@@ -4,7 +4,6 @@ Partial Friend Class OptionWind
 	Private Sub MakeFlatLimit(ByVal LineNum As Integer, ByVal Ymin As Double, ByVal Ymax As Double)
 		Dim Level As Double
 
-		Level = Nothing
 		If (LineNum = 0) Then Level = Ymin Else Level = Ymax
 		O_Limit(LineNum).NumPoints = 0
 		O_Limit(LineNum).Y(0) = Level
@@ -49,7 +48,6 @@ Partial Friend Class OptionWind
 	''' </summary>
 	Private Sub ReCompact(ByVal LineNum As Integer)
 		Dim i, Top As Integer
-		Top = Nothing
 		i = -1
 		Dim TmpLim As New LimitDef(O_Limit(LineNum).NumPoints)
 		TmpLim.Custom = O_Limit(LineNum).Custom
@@ -77,7 +75,6 @@ Partial Friend Class OptionWind
 	''' </summary>
 	Private Sub LoadCustoms()
 		Dim LineNum As Integer
-		LineNum = Nothing
 		For LineNum = 0 To 1
 			If (O_Limit(LineNum).Custom = False) Then
 				Try
@@ -91,7 +88,6 @@ Partial Friend Class OptionWind
 
 	Private Sub LoadEnValid(ByVal LineNum As Integer)
 		Dim i As Integer
-		i = Nothing
 		' Covers 30 points, which is six pages of five. A point is enabled only if neither its X
 		' nor its Y is the empty marker.
 		For i = 0 To 29
@@ -180,35 +176,33 @@ Partial Friend Class OptionWind
 	Private Sub SetDisplayedLimitPoints()
 		Dim LineNum As Integer
 		Dim i, Lower, Upper As Integer
-		i = Nothing
-		LineNum = Nothing
 		' Page 2 gives points 10 to 14. These show in rows 1 to 5 and are labelled 11 to 15. Row
 		' controls are looked up by name, so they must be named with suffixes 1 to 5.
 		Lower = WhatIndex(LimitPage, 0)
 		Upper = WhatIndex(LimitPage, 4)
 		For i = Lower To Upper
 			LineNum = i + 1 - Lower
-			LimitPointGroupBox.Controls.Item("LabelL" & CStr(LineNum)).Text = CStr(i + 1)
+			LimitPointGroupBox.Controls.Item("LabelL" & LineNum).Text = CStr(i + 1)
 			If (O_Limit(LimitIndex).X(i) < -20999) Then
-				LimitPointGroupBox.Controls.Item("LimX" & CStr(LineNum)).Text = ""
+				LimitPointGroupBox.Controls.Item("LimX" & LineNum).Text = ""
 				' Writing the display also clears the enable state of any empty point.
 				LimEnState(LimitIndex, i) = False
 			Else
-				LimitPointGroupBox.Controls.Item("LimX" & CStr(LineNum)).Text = O_Limit(LimitIndex).X(i).ToString("G")
+				LimitPointGroupBox.Controls.Item("LimX" & LineNum).Text = O_Limit(LimitIndex).X(i).ToString("G")
 			End If
 			If (O_Limit(LimitIndex).Y(i) < -998) Then
-				LimitPointGroupBox.Controls.Item("LimY" & CStr(LineNum)).Text = ""
+				LimitPointGroupBox.Controls.Item("LimY" & LineNum).Text = ""
 				LimEnState(LimitIndex, i) = False
 			Else
 				If (YLimRawUnits.Checked) Then
-					LimitPointGroupBox.Controls.Item("LimY" & CStr(LineNum)).Text = O_Limit(LimitIndex).Y(i).ToString("G")
+					LimitPointGroupBox.Controls.Item("LimY" & LineNum).Text = O_Limit(LimitIndex).Y(i).ToString("G")
 				Else
 					' Stored Y is in RawDataUnits and is converted only for display.
-					LimitPointGroupBox.Controls.Item("LimY" & CStr(LineNum)).Text = U1toU2(O_Limit(LimitIndex).Y(i), O_Options.RawDataUnits, O_Options.Units, 0, 0).ToString("G")
+					LimitPointGroupBox.Controls.Item("LimY" & LineNum).Text = U1toU2(O_Limit(LimitIndex).Y(i), O_Options.RawDataUnits, O_Options.Units, 0, 0).ToString("G")
 				End If
 			End If
-			CType(LimitPointGroupBox.Controls.Item("LimEN" & CStr(LineNum)), CheckBox).Checked = LimEnState(LimitIndex, i)
-			CType(LimitPointGroupBox.Controls.Item("Yrel_Box" & CStr(LineNum)), CheckBox).Checked = O_Limit(LimitIndex).Yrel(i)
+			CType(LimitPointGroupBox.Controls.Item("LimEN" & LineNum), CheckBox).Checked = LimEnState(LimitIndex, i)
+			CType(LimitPointGroupBox.Controls.Item("Yrel_Box" & LineNum), CheckBox).Checked = O_Limit(LimitIndex).Yrel(i)
 		Next i
 	End Sub
 	Private Function WhatIndex(ByVal Page As Integer, ByVal Line As Integer) As Integer
@@ -249,7 +243,6 @@ Partial Friend Class OptionWind
 
 	Private Sub XminvalBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles XminvalBox.Validated
 		Dim Value As Double
-		Value = Nothing
 		Try
 			Value = Double.Parse(XminvalBox.Text, Globalization.NumberStyles.Any)
 			Value = FreqRound(Value)
@@ -268,7 +261,6 @@ Partial Friend Class OptionWind
 
 	Private Sub XmaxvalBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles XmaxvalBox.Validated
 		Dim Value As Double
-		Value = Nothing
 		Try
 			Value = Double.Parse(XmaxvalBox.Text, Globalization.NumberStyles.Any)
 			Value = FreqRound(Value)
@@ -291,7 +283,6 @@ Partial Friend Class OptionWind
 
 	Private Sub YminvalBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles YminvalBox.Validated
 		Dim Value As Double
-		Value = Nothing
 		Try
 
 			' Converts from the current units to the same units. A result below -998 is treated as
@@ -312,7 +303,6 @@ Partial Friend Class OptionWind
 
 	Private Sub YmaxvalBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles YmaxvalBox.Validated
 		Dim Value As Double
-		Value = Nothing
 		Try
 
 			Value = U1toU2(Double.Parse(YmaxvalBox.Text, Globalization.NumberStyles.Any), O_Options.Units, O_Options.Units, 0, 0)
@@ -337,7 +327,6 @@ Partial Friend Class OptionWind
 	''' </summary>
 	Private Sub ActiveTrace_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles MarkersTraceList.SelectedIndexChanged, ScaleTraceList.SelectedIndexChanged
 		Dim N As Integer ' new trace #
-		N = Nothing
 		Try
 			N = CType(sender, ComboBox).SelectedIndex
 			If (O_Options.ActiveTraceNum <> N) Then
@@ -356,7 +345,6 @@ Partial Friend Class OptionWind
 
 	Private Sub OffsetBox_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles OffsetBox.Validated
 		Dim Value As Double
-		Value = Nothing
 		Try
 			Value = Double.Parse(OffsetBox.Text, Globalization.NumberStyles.Any)
 			Value = RoundFloat(Value)
@@ -382,24 +370,16 @@ Partial Friend Class OptionWind
 		Dim NewUnits As Integer
 		NewUnits = 99
 		Dim NewYmax As Double
-		NewYmax = Nothing
 		Dim NewYmin As Double
-		NewYmin = Nothing
 		Dim TmpMax As Double
-		TmpMax = Nothing
 		Dim i As Integer
-		i = Nothing
 		Dim k As Integer
-		k = Nothing
 		Dim TmpExp As Integer
-		TmpExp = Nothing
 		Dim FirstPoint As Integer
 		FirstPoint = WhatIndex(LimitPage, 0)
 		Dim Ylims(4) As String
 		Dim YUnitsText As String
-		YUnitsText = Nothing
 		Dim TmpErr As Exception
-		TmpErr = Nothing
 		' CheckedChanged fires for both the button being cleared and the one being set. Loading
 		' also suppresses all of this while the form fills its controls.
 		If (Loading = False) Then
@@ -509,7 +489,7 @@ Partial Friend Class OptionWind
 				YminvalBox.Text = O_Options.Ymin.ToString("G")
 				If (YLimRawUnits.Checked = False) Then 'convert displayed limits
 					For i = 0 To 4
-						LimitPointGroupBox.Controls.Item("LimY" & CStr(i + 1)).Text = Ylims(i)
+						LimitPointGroupBox.Controls.Item("LimY" & i + 1).Text = Ylims(i)
 					Next i
 				End If
 				'special limit handling
@@ -602,10 +582,9 @@ Partial Friend Class OptionWind
 	Private Sub FreqVal(ByVal MarkerNum As Integer)
 		Dim FreqBox As TextBox
 		Dim TmpVal As Double
-		TmpVal = Nothing
-		FreqBox = CType(MarkerGroupBox.Controls.Item("FreqBoxM" & CStr(MarkerNum)), TextBox)
+		FreqBox = CType(MarkerGroupBox.Controls.Item("FreqBoxM" & MarkerNum), TextBox)
 		Dim Vis As CheckBox
-		Vis = CType(MarkerGroupBox.Controls.Item("VisCheckM" & CStr(MarkerNum)), CheckBox)
+		Vis = CType(MarkerGroupBox.Controls.Item("VisCheckM" & MarkerNum), CheckBox)
 
 		' An empty box sets the marker frequency to 0 and hides the marker.
 		If (FreqBox.Text = "") Then 'empty, so disable it
@@ -690,9 +669,8 @@ Partial Friend Class OptionWind
 		Dim FreqBox As TextBox
 		Dim DeltaBox As ComboBox
 		Dim OtherMarker As Integer
-		OtherMarker = Nothing
-		DeltaBox = CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & CStr(MarkerNum)), ComboBox)
-		FreqBox = CType(MarkerGroupBox.Controls.Item("FreqBoxM" & CStr(MarkerNum)), TextBox)
+		DeltaBox = CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & MarkerNum), ComboBox)
+		FreqBox = CType(MarkerGroupBox.Controls.Item("FreqBoxM" & MarkerNum), TextBox)
 		Dim Val As Double
 		Val = Double.Parse(FreqBox.Text, Globalization.NumberStyles.Any)
 
@@ -708,7 +686,7 @@ Partial Friend Class OptionWind
 			O_Options.MDelta(MarkerNum - 1) = 0
 			' OtherMarker runs over all six delta lists, DeltaBoxM1 to DeltaBoxM6.
 			For OtherMarker = 0 To 5
-				DeltaBox = CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & CStr(OtherMarker + 1)), ComboBox)
+				DeltaBox = CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & OtherMarker + 1), ComboBox)
 				If DeltaBox.SelectedIndex = MarkerNum Then
 					DeltaBox.SelectedIndex = 0
 					O_Options.MDelta(OtherMarker) = 0
