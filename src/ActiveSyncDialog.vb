@@ -141,7 +141,7 @@ Class ActiveSyncDialog
         Me.BringToFront()
         Me.Show()
         Select Case SubDirStyle
-            Case 0 'All files go to the same place
+            Case SubDirEnum.None 'All files go to the same place
                 ' In this mode Auto_Over is not used: existing PC files are always overwritten
                 ' without asking.
                 For Each FN As String In File_Names
@@ -167,7 +167,7 @@ Class ActiveSyncDialog
                             Throw New System.Exception("Error 5060. File transfer failure!")
                     End Select
                 Next
-            Case 1 'sub divide by date file modified
+            Case SubDirEnum.ByDate 'sub divide by date file modified
                 For Each FN As String In File_Names
                     ''Find modification date and make it a sub dir string
                     File_Date = MyRapi.GetDeviceFileTime(SH_Path & "\" & FN, RAPI.RAPIFileTime.LastModifiedTime)
@@ -199,7 +199,7 @@ Class ActiveSyncDialog
                     End Select
 
                 Next
-            Case 2 'Sub divide by file extension
+            Case SubDirEnum.ByName 'Sub divide by file extension
                 MsgBox("Error 5100. No code to do this yet!")
         End Select
         ' Trims Full_Path to the files actually copied; declined files were never stored, so the
@@ -433,7 +433,7 @@ Class ActiveSyncDialog
         Dim TempList As FileList = GetSHFileList("\FlashFX Disk\*")
         For Each InfoOnFile As FileInformation In TempList
             ' Bit 16 is the directory attribute. Top-level files on the disk are not touched.
-            If (InfoOnFile.FileAttributes And 16) = 16 Then ''It's a dir
+            If (InfoOnFile.FileAttributes And GlobalConst._Dir) = GlobalConst._Dir Then ''It's a dir
                 ' Old is skipped so files already moved there are not processed again; the other
                 ' two folders keep user data.
                 If InfoOnFile.FileName <> "Documents and Settings" AndAlso InfoOnFile.FileName <> "My Lists" AndAlso InfoOnFile.FileName <> "Old" Then
@@ -456,7 +456,7 @@ Class ActiveSyncDialog
         Dim SubList As FileList
         ' EndsWith and the name compare are case-sensitive, so a ".DLL" file falls through to the
         ' delete branch.
-        If (TempAttr And 16) = 16 Then ''It's another dir!
+        If (TempAttr And GlobalConst._Dir) = GlobalConst._Dir Then ''It's another dir!
             ''Must recurse for each subfolder
             SubList = GetSHFileList(TempFullPath & "\*")
             If SubList IsNot Nothing Then
@@ -480,7 +480,7 @@ Class ActiveSyncDialog
                 ' Bit 1 is read-only and is cleared before deleting. Subtracting 1 is valid
                 ' because the bit is known to be set. A failure only warns and continues with the
                 ' next file.
-                If (TempAttr And 1) = 1 Then MyRapi.SetDeviceFileAttributes(TempFullPath, TempAttr - 1)
+                If (TempAttr And GlobalConst._ReadOnly) = GlobalConst._ReadOnly Then MyRapi.SetDeviceFileAttributes(TempFullPath, TempAttr - GlobalConst._ReadOnly)
                 MyRapi.DeleteDeviceFile(TempFullPath)
             Catch exc As Exception
                 MsgBox("Warning on: " & TempName)

@@ -66,30 +66,30 @@ Friend Class Convert
         ' The sign of Prefix is flipped before ScaleLabel picks the prefix.
         PrefixString = ScaleLabel(MeasClass, MeasID, Units, -Prefix)
         Select Case MeasClass
-            Case 1
+            Case GlobalConst.ID_ClassVNA
                 Select Case Units
-                    Case 22
+                    Case GlobalConst.ID_RLdB
                         PrefixString = "Return Loss (" & PrefixString & ")"
-                    Case 21
+                    Case GlobalConst.ID_VSWR
                         PrefixString = "Reflection (" & PrefixString & ")"
-                    Case 23
+                    Case GlobalConst.ID_Rho
                         PrefixString = "Reflection (" & PrefixString & ")"
-                    Case 24
+                    Case GlobalConst.MatchEff
                         PrefixString = "Match (" & PrefixString & ")"
-                    Case 25
+                    Case GlobalConst.ReflectPercent
                         PrefixString = "Reflection (" & PrefixString & ")"
-                    Case 299
+                    Case GlobalConst.ID_CableLossdB
                         PrefixString = "Cable Loss (" & PrefixString & ")"
-                    Case 298
+                    Case GlobalConst.ID_GaindB
                         PrefixString = "Gain or Loss (" & PrefixString & ")"
                     Case Else
                         PrefixString = "Loss (" & PrefixString & ")"
                 End Select
-            Case 2
+            Case GlobalConst.ID_ClassSpecAn
                 Select Case Units
-                    Case 0, 6
+                    Case GlobalConst.ID_dBm, GlobalConst.ID_W
                         PrefixString = "Power (" & PrefixString & ")"
-                    Case 8, 9, 10, 16
+                    Case GlobalConst.ID_dBuV, GlobalConst.ID_dBmV, GlobalConst.ID_dBV, GlobalConst.ID_V
                         PrefixString = "Voltage (" & PrefixString & ")"
                 End Select
             Case Else
@@ -131,37 +131,37 @@ Friend Class Convert
                 NewPrefix = 18
         End Select
         Select Case MeasClass
-            Case 1
+            Case GlobalConst.ID_ClassVNA
                 Select Case Units
-                    Case 21
+                    Case GlobalConst.ID_VSWR
                         Str = Str & "VSWR"
-                    Case 23
+                    Case GlobalConst.ID_Rho
                         Str = Str & "Rho"
-                    Case 24, 25
+                    Case GlobalConst.MatchEff, GlobalConst.ReflectPercent
                         Str = Str & "%"
                     Case Else
                         Str = Str & "dB"
                 End Select
-            Case 2
+            Case GlobalConst.ID_ClassSpecAn
                 Select Case Units
-                    Case 0
+                    Case GlobalConst.ID_dBm
                         Str = Str & "dBm"
-                    Case 6
+                    Case GlobalConst.ID_W
                         Str = Str & "W"
-                    Case 8
+                    Case GlobalConst.ID_dBuV
                         Str = Str & "dBuV"
-                    Case 9
+                    Case GlobalConst.ID_dBmV
                         Str = Str & "dBmV"
-                    Case 10
+                    Case GlobalConst.ID_dBV
                         Str = Str & "dBV"
-                    Case 16
+                    Case GlobalConst.ID_V
                         Str = Str & "V"
                     Case Else
                         MsgBox("Unknown units!")
                         Str = "??"
                 End Select
                 ' The "/m" is added even after "??" for unknown units.
-                If MeasID = 29 Then
+                If MeasID = GlobalConst.ID_FieldStr Then
                     Str = Str & "/m"
                 End If
             Case Else
@@ -266,7 +266,7 @@ Friend Class Convert
             Return -999
         End If
         Select Case FromUnits
-            Case 22, 21, 23, 24, 25, 20, 299
+            Case GlobalConst.ID_RLdB, GlobalConst.ID_VSWR, GlobalConst.ID_Rho, GlobalConst.MatchEff, GlobalConst.ReflectPercent, GlobalConst.ID_GenericdB, GlobalConst.ID_CableLossdB
                 Output = UnitsToRLdB(InputPoint, FromUnits)
                 If Output < -998 Then
                     Return -999
@@ -278,7 +278,7 @@ Friend Class Convert
                 Output = RoundFloat(Output)
                 Return Output
             ' For 298 the value only shifts by the offset, and ToUnits is ignored.
-            Case 298
+            Case GlobalConst.ID_GaindB
                 Output = InputPoint - OldOffset + NewOffset
                 Output = RoundFloat(Output)
                 Return Output
@@ -298,24 +298,24 @@ Friend Class Convert
         Dim Output As Double = 0
 
         Select Case Units
-            Case 0
+            Case GlobalConst.ID_dBm
                 Output = Value
-            Case 6
+            Case GlobalConst.ID_W
                 ' With this floor, 1E-53 W comes out as exactly -500 dBm, the same as the clamp
                 ' below. It also keeps Log10 away from zero or negative values.
                 If Value < 1.0E-53 Then
                     Value = 1.0E-53
                 End If
                 Output = 30 + 10 * Math.Log10(Value)
-            Case 8
+            Case GlobalConst.ID_dBuV
                 ' The voltage units assume 50 ohms, and 10 * Log10(50) is about 16.99. For
                 ' example, 0 dBm gives about 107 in unit 8.
                 Output = Value - 10 * Math.Log10(50) - 90
-            Case 9
+            Case GlobalConst.ID_dBmV
                 Output = Value - 10 * Math.Log10(50) - 30
-            Case 10
+            Case GlobalConst.ID_dBV
                 Output = Value - 10 * Math.Log10(50) + 30
-            Case 16
+            Case GlobalConst.ID_V
                 If Value < 2.0E-26 Then
                     Value = 2.0E-26
                 End If
@@ -338,9 +338,9 @@ Friend Class Convert
         Dim Output As Double = 0
 
         Select Case Units
-            Case 0
+            Case GlobalConst.ID_dBm
                 Output = Value
-            Case 6
+            Case GlobalConst.ID_W
                 ' At or below -500, the linear units give 0, which mirrors the floor in
                 ' UnitsTodBm. For example, 30 dBm is 1 in unit 6, and 0 dBm is about 0.2236 in
                 ' unit 16.
@@ -349,13 +349,13 @@ Friend Class Convert
                 Else
                     Output = 10 ^ ((Value - 30) / 10)
                 End If
-            Case 8
+            Case GlobalConst.ID_dBuV
                 Output = Value + 10 * Math.Log10(50) + 90
-            Case 9
+            Case GlobalConst.ID_dBmV
                 Output = Value + 10 * Math.Log10(50) + 30
-            Case 10
+            Case GlobalConst.ID_dBV
                 Output = Value + 10 * Math.Log10(50) - 30
-            Case 16
+            Case GlobalConst.ID_V
                 If Value <= -500 Then
                     Output = 0
                 Else
@@ -371,9 +371,9 @@ Friend Class Convert
         Dim Output As Double = 0
 
         Select Case Units
-            Case 22
+            Case GlobalConst.ID_RLdB
                 Output = Value
-            Case 21
+            Case GlobalConst.ID_VSWR
                 If Value <= 1.00002 Then
                     Output = -100
                 Else
@@ -381,27 +381,27 @@ Friend Class Convert
                     ' 1.00002 would give a logarithm of zero or less, so they map to -100.
                     Output = 20 * Math.Log10((Value - 1) / (Value + 1))
                 End If
-            Case 23
+            Case GlobalConst.ID_Rho
                 If Value <= 0.00001 Then
                     Output = -100
                 Else
                     Output = 20 * Math.Log10(Value)
                 End If
-            Case 24
+            Case GlobalConst.MatchEff
                 If Value >= 99.99999999 Then
                     Output = -100
                 Else
                     ' For example, 90 gives 10 * Log10(0.1) = -10 dB.
                     Output = 10 * Math.Log10(1 - (Value / 100))
                 End If
-            Case 25
+            Case GlobalConst.ReflectPercent
                 If Value <= 0.00000001 Then
                     Output = -100
                 Else
 
                     Output = 10 * Math.Log10(Value / 100)
                 End If
-            Case 299
+            Case GlobalConst.ID_CableLossdB
                 Output = 2 * Value
             Case Else
                 Return -999
@@ -419,9 +419,9 @@ Friend Class Convert
         Dim Output As Double = 0
 
         Select Case Units
-            Case 22
+            Case GlobalConst.ID_RLdB
                 Output = Value
-            Case 21
+            Case GlobalConst.ID_VSWR
                 If Value <= -100 Then
                     Output = 1
                 ElseIf Value >= -0.08 Then
@@ -430,7 +430,7 @@ Friend Class Convert
                     Output = 10 ^ (Value / 20)
                     Output = (1 + Output) / (1 - Output)
                 End If
-            Case 23
+            Case GlobalConst.ID_Rho
                 If Value <= -100 Then
                     Output = 0
                 Else
@@ -441,7 +441,7 @@ Friend Class Convert
                 ElseIf Output < 0 Then
                     Output = 0
                 End If
-            Case 24
+            Case GlobalConst.MatchEff
                 If Value <= -100 Then
                     Output = 100
                 Else
@@ -452,7 +452,7 @@ Friend Class Convert
                 ElseIf Output < 0 Then
                     Output = 0
                 End If
-            Case 25
+            Case GlobalConst.ReflectPercent
                 If Value <= -100 Then
                     Output = 0
                 Else
@@ -463,7 +463,7 @@ Friend Class Convert
                 ElseIf Output < 0 Then
                     Output = 0
                 End If
-            Case 299
+            Case GlobalConst.ID_CableLossdB
                 Output = Value / 2
             Case Else
                 ' The -999 result lets U1toU2's callers detect a target unit that isn't handled.

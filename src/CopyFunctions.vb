@@ -386,7 +386,7 @@ Friend Class DTFStruct
     ''' <summary>
     ''' ValidateOther throws if this falls outside 1 to 11265.
     ''' </summary>
-    Friend NumPts_0Rel As Integer = 11265
+    Friend NumPts_0Rel As Integer = GlobalConst.MostPoints
 
     ''' <summary>
     ''' Only ValidateDist updates this; until it runs MaxDist stays 1.
@@ -429,7 +429,7 @@ Friend Class DTFStruct
         If Me.StartDist < 0 Then Me.StartDist = 0
 
         'if start distance is too close to stop distance, it is moved below it
-        If Me.DistanceUnits = 1 Then 'minus 1 ft
+        If Me.DistanceUnits = GlobalConst.ID_Meters Then 'minus 1 ft
             ' With DistanceUnits = 1 the gap kept below StopDist is 0.1; for StopDist 10 a
             ' StartDist of 9.95 becomes 9.9. StopDist below 0.1 gives StartDist 0 and a smaller
             ' gap.
@@ -466,25 +466,25 @@ Friend Class DTFStruct
 
         ' This exception leaves WindowType and YUnits unchecked, while Vp, CableLoss and Span have
         ' already been changed.
-        If Me.NumPts_0Rel <= 0 OrElse Me.NumPts_0Rel > 11265 Then
+        If Me.NumPts_0Rel <= 0 OrElse Me.NumPts_0Rel > GlobalConst.MostPoints Then
             Throw New Exception("Error 6010. Major point error.")
         End If
 
         ' Only window types 0 to 3 are accepted; any other value falls back to 0.
         Select Case Me.WindowType
-            Case 0, 1, 2, 3
+            Case GlobalConst.SmoothNone, GlobalConst.SmoothLow, GlobalConst.SmoothMed, GlobalConst.SmoothHigh
                 'do nothing they are fine
             Case Else
-                Me.WindowType = 0
+                Me.WindowType = GlobalConst.SmoothNone
         End Select
 
         'validate yunits
         Select Case Me.YUnits
-            Case 21, 22, 23, 24, 25
+            Case GlobalConst.ID_VSWR, GlobalConst.ID_RLdB, GlobalConst.ID_Rho, GlobalConst.MatchEff, GlobalConst.ReflectPercent
                 'do nothing they are fine
             Case Else
                 ' The fallback is 22, not the field's default of 23.
-                Me.YUnits = 22
+                Me.YUnits = GlobalConst.ID_RLdB
         End Select
 
     End Sub

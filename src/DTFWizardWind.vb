@@ -39,7 +39,7 @@ Class DTFWizardWind
         Next
 
         ' set up labels for metric/english
-        If DTF(0).DistanceUnits = 1 Then
+        If DTF(0).DistanceUnits = GlobalConst.ID_Meters Then
             PickMeters.Checked = True
             LossLabel.Text = "&Loss (dB/m)"
             MaxLabel.Text = "Max Distance (m)"
@@ -158,13 +158,13 @@ Class DTFWizardWind
 
         ' load window type
         Select Case (DTF(Trace).WindowType)
-            Case 0
+            Case GlobalConst.SmoothNone
                 WindowNone.Checked = True
-            Case 1
+            Case GlobalConst.SmoothLow
                 WindowLow.Checked = True
-            Case 2
+            Case GlobalConst.SmoothMed
                 WindowMed.Checked = True
-            Case 3
+            Case GlobalConst.SmoothHigh
                 WindowHigh.Checked = True
         End Select
 
@@ -457,7 +457,7 @@ Class DTFWizardWind
                 ConvRatio = DistanceUnitConversion(0, 1, 1)
                 For j = 0 To NumTraces
                     'first set to metric
-                    DTF(j).DistanceUnits = 1
+                    DTF(j).DistanceUnits = GlobalConst.ID_Meters
 
                     'now convert distance values from feet
                     'convert cable loss, others computed when distance params set
@@ -478,7 +478,7 @@ Class DTFWizardWind
                 ConvRatio = DistanceUnitConversion(1, 0, 1)
                 For j = 0 To NumTraces
                     'first set to feet
-                    DTF(j).DistanceUnits = 0
+                    DTF(j).DistanceUnits = GlobalConst.ID_Feet
 
                     'now convert distance values from meters
                     'convert cable loss, others computed when distance params set

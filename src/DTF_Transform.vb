@@ -93,14 +93,14 @@ Class DTF_Transform
         Const W_BH4thDeriv3 As Double = 0.14128
         Const W_BH4thDeriv4 As Double = 0.01168
         Select Case L_WindowType
-            Case 1 'Hanning Window
+            Case GlobalConst.SmoothLow 'Hanning Window
                 C0 = W_HaningDeriv1
                 C1 = W_HaningDeriv2
-            Case 2 '1st derivative Blackman-Harris window
+            Case GlobalConst.SmoothMed '1st derivative Blackman-Harris window
                 C0 = W_BH1stDeriv1
                 C1 = W_BH1stDeriv2
                 C2 = W_BH1stDeriv3
-            Case 3 '4th derivative Blackman-Harris window
+            Case GlobalConst.SmoothHigh '4th derivative Blackman-Harris window
                 C0 = W_BH4thDeriv1
                 C1 = W_BH4thDeriv2
                 C2 = W_BH4thDeriv3

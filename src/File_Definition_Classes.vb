@@ -32,12 +32,12 @@ Class SingleTrace
     Friend AverageLimit As Integer = 0
     Friend PeakHold As Integer = 0
     Friend PeakHoldMode As Integer = 0
-    Friend Points As Integer = 11265
+    Friend Points As Integer = GlobalConst.MostPoints
     ''' <summary>
     ''' New Double(11265) gives 11266 elements, one more than the default Points.
     ''' </summary>
-    Friend Yvalue() As Double = New Double(11265) {}
-    Friend FSYvalue() As Double = New Double(11265) {}
+    Friend Yvalue() As Double = New Double(GlobalConst.MostPoints) {}
+    Friend FSYvalue() As Double = New Double(GlobalConst.MostPoints) {}
     Friend Volume As Integer = 0
     Friend WaterFallMode As Integer = 0
     Friend FSBeepMode As Integer = 0
@@ -250,8 +250,8 @@ Class LimitDef
             Yrel(nIndex) = False
             ' These fill values lie outside the ranges ValidateNulls accepts, so every point
             ' up to NumPoints must be assigned before validation passes.
-            X(nIndex) = -21000
-            Y(nIndex) = -999
+            X(nIndex) = GlobalConst.XNull
+            Y(nIndex) = GlobalConst.ProENull
             FakePt(nIndex) = False
         Next
     End Sub
@@ -345,7 +345,7 @@ Class GraphOptions
     Friend MAmpt(5) As Double
 #End Region 'Marker Settings
 
-    Friend GraphPoints As Integer = 11265
+    Friend GraphPoints As Integer = GlobalConst.MostPoints
     Friend Xmax As Double = 1.0
     Friend Xmin As Double = 0.0
     Friend ActiveTraceNum As Integer = 0

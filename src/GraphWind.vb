@@ -55,7 +55,7 @@ Friend Class GraphWind
 
     Private Sub EnableMeasureCommands()
         Select Case G_Options.MeasClass
-            Case 1 'VNA
+            Case GlobalConst.ID_ClassVNA 'VNA
                 ' Text export is disabled while the Smith chart is shown.
                 If G_Options.SmithMode Then
                     MainForm.ExportTextToolStripMenuItem.Enabled = False
@@ -63,7 +63,7 @@ Friend Class GraphWind
                     MainForm.ExportTextToolStripMenuItem.Enabled = True
                 End If
 
-                If G_Options.MeasID <> 4 Then
+                If G_Options.MeasID <> GlobalConst.ID_Gain Then
                     MainForm.MeasurementsToolStripMenuItem.Visible = True
                     MainForm.DTFSettingsToolStripMenuItem.Visible = True
                     MainForm.EnableVnaCommands(True)
@@ -73,7 +73,7 @@ Friend Class GraphWind
                     MainForm.DTFSettingsToolStripMenuItem.Visible = False
                     MainForm.EnableVnaCommands(False)
                 End If
-            Case 2 'SA
+            Case GlobalConst.ID_ClassSpecAn 'SA
                 MainForm.EnableSaCommands(True)
                 MainForm.ExportTextToolStripMenuItem.Enabled = True
                 MainForm.MeasurementsToolStripMenuItem.Visible = False
@@ -112,8 +112,8 @@ Friend Class GraphWind
         Pesgo1.PePlot.Option.NullDataGaps = False
         ' -999 marks unused points in both X and Y. Elsewhere, values of -998 and below are read
         ' as failed conversions.
-        Pesgo1.PeData.NullDataValue = -999
-        Pesgo1.PeData.NullDataValueX = -999
+        Pesgo1.PeData.NullDataValue = GlobalConst.ProENull
+        Pesgo1.PeData.NullDataValueX = GlobalConst.ProENull
 
         ' TEXT
         Pesgo1.PeAnnotation.Show = True
@@ -202,7 +202,7 @@ Friend Class GraphWind
         Dim Span As Double = 0
         Dim Start As Double = 0
         Dim PointFreq As Double
-        Dim Conv_Y(11265) As Double
+        Dim Conv_Y(GlobalConst.MostPoints) As Double
         Dim PointOffset As Double = 0
 
         'Define Number of Subsets (channels or traces) and number of points
@@ -228,20 +228,20 @@ Friend Class GraphWind
             ' again from the offsets stored in the traces.
             NewOffsets(i) = G_Traces(i).Offset
 
-            If G_Options.MeasClass = 1 Then 'VNA
+            If G_Options.MeasClass = GlobalConst.ID_ClassVNA Then 'VNA
                 ReDim Conv_Y(L_Traces(i).Points)
             End If
 
             Select Case G_Options.MeasID
-                Case 29 'field strength
+                Case GlobalConst.ID_FieldStr 'field strength
                     PointOffset = L_Traces(i).StartFreq
                     Span = L_Traces(i).StopFreq - L_Traces(i).StartFreq
                     Conv_Y = Convert.FieldStrength_BatchConvert(L_Traces(i).Yvalue, L_Traces(i).Points, G_Options.RawDataUnits, G_Options.Units, 0, L_Traces(i).Offset, L_Traces(i).StartFreq, L_Traces(i).StopFreq, L_Traces(i).MeasDoub3)
-                Case 28 'time
+                Case GlobalConst.ID_TimeDom 'time
                     PointOffset = 0
                     Span = L_Traces(i).MeasDoub1
                     Conv_Y = Convert.BatchConvert(L_Traces(i).Yvalue, G_Options.RawDataUnits, G_Options.Units, 0, L_Traces(i).Offset)
-                Case 2 'DTF
+                Case GlobalConst.ID_DTF 'DTF
                     PointOffset = L_Traces(i).StartDist
                     Span = L_Traces(i).StopDist - L_Traces(i).StartDist
                     Conv_Y = Convert.BatchConvert(L_Traces(i).Yvalue, G_Options.RawDataUnits, G_Options.Units, 0, L_Traces(i).Offset)
@@ -266,8 +266,8 @@ Friend Class GraphWind
             For j = L_Traces(i).Points + 1 To G_Options.GraphPoints
                 ' Traces shorter than GraphPoints are filled with the -999 null value set in
                 ' InitializeGraph, so every subset has the same point count.
-                Pesgo1.PeData.Xii(i, j) = -999
-                Pesgo1.PeData.Yii(i, j) = -999
+                Pesgo1.PeData.Xii(i, j) = GlobalConst.ProENull
+                Pesgo1.PeData.Yii(i, j) = GlobalConst.ProENull
             Next
         Next
 
@@ -300,7 +300,7 @@ Friend Class GraphWind
 
     Private Sub DataTables()
         'Initialize tables
-        Pesgo1.PeAnnotation.Table.Working = 0
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.Marker_Table
         ' The tables are: 0 for markers, 1 for limit info, 2 for the pass/fail banner and 3 for
         ' sweep settings.
         Pesgo1.PeAnnotation.Table.Rows = 3
@@ -310,7 +310,7 @@ Friend Class GraphWind
         Pesgo1.PeAnnotation.Table.Border = TABorder.Single
         Pesgo1.PeAnnotation.Table.Show = False
 
-        Pesgo1.PeAnnotation.Table.Working = 1
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.LimitDef_Table
         Pesgo1.PeAnnotation.Table.Rows = 2
         Pesgo1.PeAnnotation.Table.Columns = 1
         Pesgo1.PeAnnotation.Table.ColumnWidth(0) = 55
@@ -318,7 +318,7 @@ Friend Class GraphWind
         Pesgo1.PeAnnotation.Table.Border = TABorder.Single
         Pesgo1.PeAnnotation.Table.Show = False
 
-        Pesgo1.PeAnnotation.Table.Working = 3
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.Sweep_Table
         Pesgo1.PeAnnotation.Table.HeaderRows = 1
         Pesgo1.PeAnnotation.Table.HeaderOrientation = TAHeaderOrientation.Column
         Pesgo1.PeAnnotation.Table.Rows = 3
@@ -332,7 +332,7 @@ Friend Class GraphWind
         SweepDataTable(G_Options.ActiveTraceNum)
         Pesgo1.PeAnnotation.Table.Show = True
 
-        Pesgo1.PeAnnotation.Table.Working = 2
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.PassFail_Table
         Pesgo1.PeAnnotation.Table.Rows = 1
         Pesgo1.PeAnnotation.Table.Columns = 1
         Pesgo1.PeAnnotation.Table.Location = SGraphTALocation.UpperMiddle
@@ -347,7 +347,7 @@ Friend Class GraphWind
     ''' </summary>
     Private Sub SweepDataTable(ByVal Active As Integer)
 
-        If G_Options.MeasClass = 2 Then
+        If G_Options.MeasClass = GlobalConst.ID_ClassSpecAn Then
             SweepDataTable_SpecAn(Active)
         Else
             SweepDataTable_VNA(Active)
@@ -360,29 +360,29 @@ Friend Class GraphWind
 
     Private Sub SweepDataTable_SpecAn(ByVal Active As Integer)
 
-        Pesgo1.PeAnnotation.Table.Working = 3
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.Sweep_Table
         Pesgo1.PeAnnotation.Table.Text(0, 0) = "Settings for: " & G_Traces(Active).TraceName
         Pesgo1.PeAnnotation.Table.Text(0, 2) = "Gps Location: " & G_Traces(Active).GPSLocation
 
         Dim BandString As String
         Select Case G_Traces(Active).RBW
-            Case 0
+            Case GlobalConst.RBW100Hz
                 BandString = "RBW: 100 Hz "
-            Case 1
+            Case GlobalConst.RBW300Hz
                 BandString = "RBW: 300 Hz "
-            Case 2
+            Case GlobalConst.RBW1kHz
                 BandString = "RBW: 1 kHz  "
-            Case 3
+            Case GlobalConst.RBW3kHz
                 BandString = "RBW: 3 kHz  "
-            Case 4
+            Case GlobalConst.RBW10kHz
                 BandString = "RBW: 10 kHz "
-            Case 5
+            Case GlobalConst.RBW30kHz
                 BandString = "RBW: 30 kHz "
-            Case 6
+            Case GlobalConst.RBW100kHz
                 BandString = "RBW: 100 kHz"
-            Case 7
+            Case GlobalConst.RBW300kHz
                 BandString = "RBW: 300 kHz"
-            Case 8
+            Case GlobalConst.RBW1MHz
                 BandString = "RBW: 1 MHz  "
             Case Else
                 BandString = "RBW: Hz     "
@@ -392,25 +392,25 @@ Friend Class GraphWind
         Pesgo1.PeAnnotation.Table.Text(1, 2) = "Atten " & G_Traces(Active).Atten & " dB"
 
         Select Case G_Traces(Active).VBW
-            Case 0
+            Case GlobalConst.VBW10Hz
                 BandString = "VBW: 10 Hz  "
-            Case 1
+            Case GlobalConst.VBW30Hz
                 BandString = "VBW: 30 Hz  "
-            Case 2
+            Case GlobalConst.VBW100Hz
                 BandString = "VBW: 100 Hz "
-            Case 3
+            Case GlobalConst.VBW300Hz
                 BandString = "VBW: 300 Hz "
-            Case 4
+            Case GlobalConst.VBW1kHz
                 BandString = "VBW: 1 kHz  "
-            Case 5
+            Case GlobalConst.VBW3kHz
                 BandString = "VBW: 3 kHz  "
-            Case 6
+            Case GlobalConst.VBW10kHz
                 BandString = "VBW: 10 kHz "
-            Case 7
+            Case GlobalConst.VBW30kHz
                 BandString = "VBW: 30 kHz "
-            Case 8
+            Case GlobalConst.VBW100kHz
                 BandString = "VBW: 100 kHz"
-            Case 9
+            Case GlobalConst.VBW300kHz
                 BandString = "VBW: 300 kHz"
             Case Else
                 BandString = "VBW: Hz     "
@@ -418,13 +418,13 @@ Friend Class GraphWind
         Pesgo1.PeAnnotation.Table.Text(2, 0) = BandString
 
         Select Case G_Traces(Active).Detection
-            Case 0
+            Case GlobalConst.ID_AvgPower
                 BandString = "Detection: Average Power"
-            Case 1
+            Case GlobalConst.ID_Sample
                 BandString = "Detection: Sample"
-            Case 2
+            Case GlobalConst.ID_NegPeak
                 BandString = "Detection: Negative Peak"
-            Case 3
+            Case GlobalConst.ID_PosPeak
                 BandString = "Detection: Positive Peak"
             Case Else
                 BandString = "Detection: Undefined"
@@ -441,7 +441,7 @@ Friend Class GraphWind
         ' Rows grow only as needed, and Rows is always set before the new row is written.
         Dim Row As Integer = 2
         Pesgo1.PeAnnotation.Table.Rows = Row + 1
-        If G_Traces(Active).FreqBand <> "" OrElse G_Traces(Active).AverageMode <> 0 Then
+        If G_Traces(Active).FreqBand <> "" OrElse G_Traces(Active).AverageMode <> GlobalConst.ID_ClearWrite Then
             Row += 1
             Pesgo1.PeAnnotation.Table.Rows = Row + 1
             If G_Traces(Active).FreqBand <> "" Then
@@ -452,13 +452,13 @@ Friend Class GraphWind
                     Pesgo1.PeAnnotation.Table.Text(Row, 1) = BandString
                 End If
             End If
-            If G_Traces(Active).AverageMode = 1 Then
+            If G_Traces(Active).AverageMode = GlobalConst.ID_PeakMaxHold Then
                 BandString = "Peak max hold on"
                 Pesgo1.PeAnnotation.Table.Text(Row, 2) = BandString
-            ElseIf G_Traces(Active).AverageMode = 2 Then
+            ElseIf G_Traces(Active).AverageMode = GlobalConst.ID_PeakMinHold Then
                 BandString = "Peak min hold on"
                 Pesgo1.PeAnnotation.Table.Text(Row, 2) = BandString
-            ElseIf G_Traces(Active).AverageMode = 3 Then
+            ElseIf G_Traces(Active).AverageMode = GlobalConst.ID_AvgOn Then
                 If G_Traces(Active).AverageCount = 1 Then
                     BandString = "Averaged " & G_Traces(Active).AverageCount & " Sweep"
                 Else
@@ -469,11 +469,11 @@ Friend Class GraphWind
         End If
 
         Select Case G_Options.MeasID
-            Case 21 'occupied
+            Case GlobalConst.ID_OccBW 'occupied
                 Row += 1
                 Pesgo1.PeAnnotation.Table.Rows = Row + 1
 
-                If G_Traces(Active).MeasInt1 = 1 Then
+                If G_Traces(Active).MeasInt1 = GlobalConst.ID_dBc Then
                     BandString = "Threshold: " & G_Traces(Active).MeasDoub1.ToString("0.###") & " dBc "
                 Else
                     BandString = "Threshold: " & G_Traces(Active).MeasDoub1.ToString("0.###") & "% "
@@ -483,7 +483,7 @@ Friend Class GraphWind
                 BandString = "Occupied BW: " & G_Traces(Active).MeasDoub2.ToString("0.###") & " MHz "
                 Pesgo1.PeAnnotation.Table.Text(Row, 2) = BandString
 
-            Case 22 'chanpwr
+            Case GlobalConst.ID_ChanPow 'chanpwr
                 Row += 1
                 Pesgo1.PeAnnotation.Table.Rows = Row + 1
 
@@ -493,7 +493,7 @@ Friend Class GraphWind
                 BandString = "Channel Power: " & G_Traces(Active).MeasDoub2.ToString("0.###") & " dBm "
                 Pesgo1.PeAnnotation.Table.Text(Row, 2) = BandString
 
-            Case 23 'adjchanpwr
+            Case GlobalConst.ID_AdjChanPow 'adjchanpwr
                 ' The adjacent-channel result needs two rows. Row - 1 holds the widths and Row
                 ' holds the powers.
                 Row += 2
@@ -518,7 +518,7 @@ Friend Class GraphWind
                 BandString = "Ratio, Lower to Center: " & G_Traces(Active).MeasDoub6.ToString("0.###") & " dB "
                 Pesgo1.PeAnnotation.Table.Text(Row, 2) = BandString
 
-            Case 27 'ctoi
+            Case GlobalConst.ID_CarToInt 'ctoi
                 Row += 1
                 Pesgo1.PeAnnotation.Table.Rows = Row + 1
 
@@ -531,16 +531,16 @@ Friend Class GraphWind
                 BandString = "CtoI Ratio: " & G_Traces(Active).MeasDoub3.ToString("0.###") & " dB "
                 Pesgo1.PeAnnotation.Table.Text(Row, 2) = BandString
 
-            Case 26 'demod
+            Case GlobalConst.ID_Demod 'demod
                 Row += 1
                 Pesgo1.PeAnnotation.Table.Rows = Row + 1
 
                 Select Case G_Traces(Active).MeasInt1
-                    Case 1
+                    Case GlobalConst.ID_DemodAM
                         BandString = "AM Modulation "
-                    Case 2
+                    Case GlobalConst.ID_DemodWideFM
                         BandString = "Wideband FM Modulation "
-                    Case 3
+                    Case GlobalConst.ID_DemodNarrowFM
                         BandString = "Narrowband FM Modulation "
                     Case Else
                         BandString = "Unknown Modulation! "
@@ -550,14 +550,14 @@ Friend Class GraphWind
                 BandString = "Demod Freq: " & G_Traces(Active).MeasDoub1.ToString("0.###") & " MHz "
                 Pesgo1.PeAnnotation.Table.Text(Row, 2) = BandString
 
-            Case 28 'ampident
+            Case GlobalConst.ID_TimeDom 'ampident
                 Row += 1
                 Pesgo1.PeAnnotation.Table.Rows = Row + 1
 
                 BandString = "Center Freq: " & Convert.FreqRound(((G_Traces(Active).StartFreq) + (G_Traces(Active).StopFreq)) / 2) & " MHz "
                 Pesgo1.PeAnnotation.Table.Text(Row, 0) = BandString
 
-            Case 29 'fieldmeas
+            Case GlobalConst.ID_FieldStr 'fieldmeas
                 Row += 1
                 Pesgo1.PeAnnotation.Table.Rows = Row + 1
 
@@ -581,20 +581,20 @@ Friend Class GraphWind
         Dim BandString As String = ""
 
         'Make graph name visible
-        Pesgo1.PeAnnotation.Table.Working = 3
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.Sweep_Table
         ' The row count is reset so that rebuilding for another trace does not keep extra rows.
         Pesgo1.PeAnnotation.Table.Rows = 3
         Pesgo1.PeAnnotation.Table.Text(0, 0) = "Settings for: " & G_Traces(Active).TraceName
 
         'Frequency range
         Select Case G_Options.MeasID
-            Case 1 'match
+            Case GlobalConst.ID_Match 'match
                 Pesgo1.PeAnnotation.Table.Text(1, 0) = "Match Msrmt"
-            Case 2 'dtf
+            Case GlobalConst.ID_DTF 'dtf
                 Pesgo1.PeAnnotation.Table.Text(1, 0) = "DTF Msrmt"
-            Case 3 'cableloss
+            Case GlobalConst.ID_Cable 'cableloss
                 Pesgo1.PeAnnotation.Table.Text(1, 0) = "Cable Loss Msrmt"
-            Case 4 'gainloss
+            Case GlobalConst.ID_Gain 'gainloss
                 Pesgo1.PeAnnotation.Table.Text(1, 0) = "Gain & Loss Msrmt"
         End Select
 
@@ -615,33 +615,33 @@ Friend Class GraphWind
         Pesgo1.PeAnnotation.Table.Text(2, 0) = CStr(G_Traces(Active).Points + 1) & " points"
         Pesgo1.PeAnnotation.Table.Text(2, 1) = "Output power: " & Format(G_Traces(Active).PowerOut, "0.0") & " dBm"
 
-        If G_Traces(Active).AverageMode = 1 Then
+        If G_Traces(Active).AverageMode = GlobalConst.ID_PeakMaxHold Then
             Pesgo1.PeAnnotation.Table.Text(2, 2) = "Max Hold"
-        ElseIf G_Traces(Active).AverageMode = 2 Then
+        ElseIf G_Traces(Active).AverageMode = GlobalConst.ID_PeakMinHold Then
             Pesgo1.PeAnnotation.Table.Text(2, 2) = "Min Hold"
-        ElseIf G_Traces(Active).AverageMode = 3 AndAlso G_Traces(Active).AverageCount > 1 Then
+        ElseIf G_Traces(Active).AverageMode = GlobalConst.ID_AvgOn AndAlso G_Traces(Active).AverageCount > 1 Then
             Pesgo1.PeAnnotation.Table.Text(2, 2) = "Averaging " & G_Traces(Active).AverageCount
         End If
 
         Select Case G_Options.MeasID
-            Case 1 'match
-            Case 2 'dtf
+            Case GlobalConst.ID_Match 'match
+            Case GlobalConst.ID_DTF 'dtf
                 Pesgo1.PeAnnotation.Table.Rows += 2
                 Pesgo1.PeAnnotation.Table.Text(3, 0) = "Cable: " & G_Traces(Active).Cable
                 Pesgo1.PeAnnotation.Table.Text(3, 1) = "Vp, Loss: " & Format(G_Traces(Active).Vp, "0.00") & ", " & Format(G_Traces(Active).Loss, "0.00") & " dB"
                 Select Case G_Traces(Active).Smoothing
-                    Case 0
+                    Case GlobalConst.SmoothNone
                         BandString = "Smoothing: None"
-                    Case 1
+                    Case GlobalConst.SmoothLow
                         BandString = "Smoothing: Low"
-                    Case 2
+                    Case GlobalConst.SmoothMed
                         BandString = "Smoothing: Med"
-                    Case 3
+                    Case GlobalConst.SmoothHigh
                         BandString = "Smoothing: High"
                 End Select
                 Pesgo1.PeAnnotation.Table.Text(3, 2) = BandString
 
-                If G_Options.DistanceUnits = 1 Then
+                If G_Options.DistanceUnits = GlobalConst.ID_Meters Then
                     BandString = " m"
                 Else
                     BandString = " ft"
@@ -649,11 +649,11 @@ Friend Class GraphWind
                 Pesgo1.PeAnnotation.Table.Text(4, 0) = "Max Dist: " & Format(G_Traces(Active).MaxDist, "0.00") & BandString
                 Pesgo1.PeAnnotation.Table.Text(4, 1) = "Resolution: " & Format(G_Traces(Active).Resolution, "0.000") & BandString
 
-            Case 3 'cable loss
+            Case GlobalConst.ID_Cable 'cable loss
                 Pesgo1.PeAnnotation.Table.Rows += 1
                 Pesgo1.PeAnnotation.Table.Text(3, 0) = "Average Loss: " & Format(G_Traces(Active).AvgCableLoss, "0.00") & " dB"
 
-            Case 4 'gain/loss
+            Case GlobalConst.ID_Gain 'gain/loss
                 Pesgo1.PeAnnotation.Table.Rows += 1
                 ' The label depends on the sign, but the value is shown signed either way.
                 If G_Traces(Active).AvgGain > 0 Then
@@ -663,7 +663,7 @@ Friend Class GraphWind
                 End If
 
                 If G_Traces(Active).BiasState Then 'chg Bias
-                    If G_Traces(Active).BiasV = 0 Then
+                    If G_Traces(Active).BiasV = GlobalConst.ID_12V Then
                         Pesgo1.PeAnnotation.Table.Text(3, 2) = "Bias Tee: +12V, " & Format(G_Traces(Active).BiasDraw, "0.00") & " A"
                     Else
                         Pesgo1.PeAnnotation.Table.Text(3, 2) = "Bias Tee: +24V, " & Format(G_Traces(Active).BiasDraw, "0.00") & " A"
@@ -679,7 +679,7 @@ Friend Class GraphWind
         ' Two rows are added below the current ones: one for position and one for time.
         Dim Row As Integer = Pesgo1.PeAnnotation.Table.Rows + 2
 
-        Pesgo1.PeAnnotation.Table.Working = 3
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.Sweep_Table
         Pesgo1.PeAnnotation.Table.Rows = Row
 
         Pesgo1.PeAnnotation.Table.Text(Row - 2, 0) = G_Traces(Active).GPS.LatField
@@ -723,7 +723,7 @@ Friend Class GraphWind
     End Sub
 
     Private Sub SetUnitsAndScale(ByRef L_Options As GraphOptions)
-        Dim Conv_Y(11265) As Double
+        Dim Conv_Y(GlobalConst.MostPoints) As Double
         Dim i As Integer = 0
         Dim j As Integer = 0
 
@@ -732,7 +732,7 @@ Friend Class GraphWind
         ' change the plotted data.
         If G_Options.MeasID <> L_Options.MeasID Then
             Select Case L_Options.MeasID
-                Case 1 'match
+                Case GlobalConst.ID_Match 'match
                     For i = 0 To L_Options.NumTraces
                         For j = 0 To G_Traces(i).Points
                             G_Traces(i).Yvalue(j) = G_Traces(i).Mag(j)
@@ -741,9 +741,9 @@ Friend Class GraphWind
                     ' Setting the old units to 299 makes the Units test below differ, so every
                     ' trace is re-plotted from the freshly rebuilt Yvalue. A new unit of 299 or 20
                     ' is swapped to 22 on the next line so the two can't match.
-                    G_Options.Units = 299
-                    If L_Options.Units = 299 OrElse L_Options.Units = 20 Then L_Options.Units = 22
-                Case 2 'dtf
+                    G_Options.Units = GlobalConst.ID_CableLossdB
+                    If L_Options.Units = GlobalConst.ID_CableLossdB OrElse L_Options.Units = GlobalConst.ID_GenericdB Then L_Options.Units = GlobalConst.ID_RLdB
+                Case GlobalConst.ID_DTF 'dtf
                     Dim Transformer As New DTF_Transform
                     Dim Local_DTF As New DTFStruct
 
@@ -770,9 +770,9 @@ Friend Class GraphWind
                         Transformer.ConvertToDTF(G_Traces(i).Mag, G_Traces(i).Phase, G_Traces(i).Yvalue, Local_DTF)
                     Next
 
-                    G_Options.Units = 299
-                    If L_Options.Units = 299 OrElse L_Options.Units = 20 Then L_Options.Units = 22
-                Case 3 'cableloss
+                    G_Options.Units = GlobalConst.ID_CableLossdB
+                    If L_Options.Units = GlobalConst.ID_CableLossdB OrElse L_Options.Units = GlobalConst.ID_GenericdB Then L_Options.Units = GlobalConst.ID_RLdB
+                Case GlobalConst.ID_Cable 'cableloss
                     For i = 0 To L_Options.NumTraces
                         For j = 0 To G_Traces(i).Points
                             G_Traces(i).Yvalue(j) = G_Traces(i).Mag(j)
@@ -781,11 +781,11 @@ Friend Class GraphWind
 
                     ' In this case the new units are forced to 299 and the old units are moved off
                     ' 299, so the Units test below always differs and the traces are re-plotted.
-                    If G_Options.Units = 299 OrElse G_Options.Units = 20 Then
-                        G_Options.Units = 22
+                    If G_Options.Units = GlobalConst.ID_CableLossdB OrElse G_Options.Units = GlobalConst.ID_GenericdB Then
+                        G_Options.Units = GlobalConst.ID_RLdB
                     End If
 
-                    L_Options.Units = 299
+                    L_Options.Units = GlobalConst.ID_CableLossdB
                 Case Else
 
             End Select
@@ -795,10 +795,10 @@ Friend Class GraphWind
             'Do scale conversion
             For i = 0 To L_Options.NumTraces
 
-                If G_Traces(i).Points <> 11265 Then ReDim Conv_Y(G_Traces(i).Points)
+                If G_Traces(i).Points <> GlobalConst.MostPoints Then ReDim Conv_Y(G_Traces(i).Points)
 
                 Select Case G_Options.MeasID
-                    Case 29 'field strength
+                    Case GlobalConst.ID_FieldStr 'field strength
                         Conv_Y = Convert.FieldStrength_BatchConvert(G_Traces(i).Yvalue, G_Traces(i).Points, G_Options.RawDataUnits, L_Options.Units, 0, NewOffsets(i), G_Traces(i).StartFreq, G_Traces(i).StopFreq, G_Traces(i).MeasDoub3)
                     Case Else
                         Conv_Y = Convert.BatchConvert(G_Traces(i).Yvalue, G_Options.RawDataUnits, L_Options.Units, 0, NewOffsets(i))
@@ -815,7 +815,7 @@ Friend Class GraphWind
                 ' only when its pending offset differs from the one it was last drawn with.
                 If G_Traces(i).Offset <> NewOffsets(i) Then
                     Select Case G_Options.MeasID
-                        Case 29 'field strength
+                        Case GlobalConst.ID_FieldStr 'field strength
                             Conv_Y = Convert.FieldStrength_BatchConvert(G_Traces(i).Yvalue, G_Traces(i).Points, 0, G_Options.Units, 0, NewOffsets(i), G_Traces(i).StartFreq, G_Traces(i).StopFreq, G_Traces(i).MeasDoub3)
                         Case Else
                             Conv_Y = Convert.BatchConvert(G_Traces(i).Yvalue, G_Options.RawDataUnits, L_Options.Units, 0, NewOffsets(i))
@@ -844,7 +844,7 @@ Friend Class GraphWind
         Else
             'Do xmin, xmax conversion
             Pesgo1.PeGrid.Configure.ManualScaleControlX = ManualScaleControl.MinMax
-            If G_Options.MeasID = 28 OrElse G_Options.MeasID = 2 Then
+            If G_Options.MeasID = GlobalConst.ID_TimeDom OrElse G_Options.MeasID = GlobalConst.ID_DTF Then
                 'time or dtf
                 L_Options.Xmin = Convert.RoundFloat(L_Options.Xmin)
                 L_Options.Xmax = Convert.RoundFloat(L_Options.Xmax)
@@ -856,10 +856,10 @@ Friend Class GraphWind
             Pesgo1.PeGrid.Configure.ManualMinX = L_Options.Xmin
             Pesgo1.PeGrid.Configure.ManualMaxX = L_Options.Xmax
         End If
-        If G_Options.MeasID = 28 Then '28=time
+        If G_Options.MeasID = GlobalConst.ID_TimeDom Then
             Pesgo1.PeString.XAxisLabel = "Time (s)"
-        ElseIf G_Options.MeasID = 2 Then '2=DTF
-            If G_Options.DistanceUnits = 1 Then
+        ElseIf G_Options.MeasID = GlobalConst.ID_DTF Then
+            If G_Options.DistanceUnits = GlobalConst.ID_Meters Then
                 Pesgo1.PeString.XAxisLabel = "Distance (m)"
             Else
                 Pesgo1.PeString.XAxisLabel = "Distance (ft)"
@@ -907,7 +907,7 @@ Friend Class GraphWind
         Select Case G_Options.MeasID
 
 
-            Case 21 'occupied
+            Case GlobalConst.ID_OccBW 'occupied
                 ' Example: Start 100 and Stop 110 give Center 105.0000005. With MeasDoub2
                 ' (occupied BW) 2, M1 is 104.0000005 and M2 is 106.0000005.
                 Center = ((G_Traces(Active).StartFreq + G_Traces(Active).StopFreq) / 2) + 0.0000005
@@ -925,7 +925,7 @@ Friend Class GraphWind
                 DrawMarker(1, G_Options.MFreq(1), ActualY(1))
                 NeedsDisplay = True
                 MarkNum = 2
-            Case 22 'chanpwr
+            Case GlobalConst.ID_ChanPow 'chanpwr
                 Center = (G_Traces(Active).StartFreq + G_Traces(Active).StopFreq) / 2
                 'm1 = -fc - chan bw/2
                 G_Options.MFreq(0) = Center - G_Traces(Active).MeasDoub1 / 2
@@ -944,7 +944,7 @@ Friend Class GraphWind
             ' Six locked markers bound the centre channel and the two adjacent channels. Example:
             ' Center 1000, MeasDoub1 (channel width) 2, MeasDoub2 (adjacent width) 1 and MeasDoub3
             ' (spacing) 5 give M1 999, M2 1001, M3 994.5, M4 995.5, M5 1004.5 and M6 1005.5.
-            Case 23 'chanpwr ratio
+            Case GlobalConst.ID_AdjChanPow 'chanpwr ratio
                 Center = (G_Traces(Active).StartFreq + G_Traces(Active).StopFreq) / 2
                 'm1 = -fc - chan bw/2
                 G_Options.MFreq(0) = Center - G_Traces(Active).MeasDoub1 / 2
@@ -987,12 +987,12 @@ Friend Class GraphWind
                 MarkNum = 6
             Case 24 'fcntr
             Case 25 'xdb
-            Case 26 'demod
-            Case 27 'ctoi
+            Case GlobalConst.ID_Demod 'demod
+            Case GlobalConst.ID_CarToInt 'ctoi
         End Select
 
         ' Place markers not constrained
-        For j = MarkNum To 5
+        For j = MarkNum To GlobalConst.EndMarker
             ' Slots below MarkNum belong to measurement-locked markers and keep their computed
             ' frequency. Only the remaining slots snap to data points or are cleared.
             If G_Options.MState(j) Then
@@ -1005,7 +1005,7 @@ Friend Class GraphWind
         Next
 
         ' Rebuild tally for delta markers
-        For j = 0 To 5
+        For j = 0 To GlobalConst.EndMarker
             ' Deltas are built only after every marker is placed, because a delta needs the X and
             ' Y of its reference marker from the same pass.
             If G_Options.MState(j) Then
@@ -1014,7 +1014,7 @@ Friend Class GraphWind
         Next
 
         'Display marker info
-        Pesgo1.PeAnnotation.Table.Working = 0
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.Marker_Table
         Pesgo1.PeAnnotation.Table.Show = NeedsDisplay
 
     End Sub
@@ -1174,13 +1174,13 @@ Friend Class GraphWind
         ToWrite = ": (" & Format(ActualX, "0.00#######") & NumSpace & Format(ActualY, "0.00") & ")"
 
         Select Case G_Options.MeasID
-            Case 21 'occupied
+            Case GlobalConst.ID_OccBW 'occupied
                 If Mnum = 0 OrElse Mnum = 1 Then
                     ToWrite = "BW M" & Mnum + 1 & ToWrite
                 Else
                     ToWrite = G_Options.MLabel(Mnum) & ToWrite
                 End If
-            Case 22 'chanpwr
+            Case GlobalConst.ID_ChanPow 'chanpwr
                 If Mnum = 0 Then
                     ToWrite = "ChanStart M" & Mnum + 1 & ToWrite
                 ElseIf Mnum = 1 Then
@@ -1188,7 +1188,7 @@ Friend Class GraphWind
                 Else
                     ToWrite = G_Options.MLabel(Mnum) & ToWrite
                 End If
-            Case 23 'chanpwr ratio
+            Case GlobalConst.ID_AdjChanPow 'chanpwr ratio
                 Select Case Mnum
                     Case 0
                         ToWrite = "ChanStart M" & Mnum + 1 & ToWrite
@@ -1208,7 +1208,7 @@ Friend Class GraphWind
         End Select
 
         'Write to table
-        Pesgo1.PeAnnotation.Table.Working = 0
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.Marker_Table
         ' Marker table 0 has 3 rows and 2 columns. Markers 0–2 use rows 0–2 of column 0, and
         ' markers 3–5 use rows 0–2 of column 1, so M5 (index 4) goes to row 1, column 1.
         Select Case Mnum
@@ -1234,7 +1234,7 @@ Friend Class GraphWind
         Pesgo1.PeAnnotation.Line.XAxisText(Mnum) = ""
 
         'Write to table
-        Pesgo1.PeAnnotation.Table.Working = 0
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.Marker_Table
         Select Case Mnum
             Case 0 To 2 'Rows
                 Pesgo1.PeAnnotation.Table.Text(Mnum, 0) = ""
@@ -1273,7 +1273,7 @@ Friend Class GraphWind
                 MarkLabel = "M" & Mnum + 1 & ": (" & Format(ActualX(Mnum), "0.00#######") & NumSpace & Format(ActualY(Mnum), "0.00") & ")"
                 ToWrite = MarkLabel & "  M" & Mnum + 1 & " - M" & G_Options.MDelta(Mnum) & ": (" & Format(DeltaFreq, "0.00#######") & NumSpace & Format(DeltaAmp, "0.00") & ")    "
 
-                Pesgo1.PeAnnotation.Table.Working = 0
+                Pesgo1.PeAnnotation.Table.Working = GlobalConst.Marker_Table
                 Select Case Mnum
                     Case 0 To 2 'Rows
                         Pesgo1.PeAnnotation.Table.Text(Mnum, 0) = ToWrite
@@ -1296,11 +1296,11 @@ Friend Class GraphWind
 
         'Write the annotation Table
         'Write main annotation
-        Pesgo1.PeAnnotation.Table.Working = 1
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.LimitDef_Table
         ' Tables 1 (limit info) and 2 (pass/fail banner) show only when at least one limit was
         ' drawn.
         Pesgo1.PeAnnotation.Table.Show = Drawn 'chg
-        Pesgo1.PeAnnotation.Table.Working = 2
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.PassFail_Table
         Pesgo1.PeAnnotation.Table.Show = Drawn
         If Drawn Then
             If Not Passed Then
@@ -1351,11 +1351,11 @@ Friend Class GraphWind
                     If i = 0 Then
                         ' The upper limit starts at slot 6, so its active points 0..N land in
                         ' slots 6..6+N. There are 32 slots (6–37) before the lower limit begins.
-                        ArrayIndex = 6
+                        ArrayIndex = GlobalConst.StartUpper
                     Else
                         ' The lower limit starts at slot 38, so its points land in slots 38..38+N,
                         ' up to slot 69, which is the last one ResetLimits clears.
-                        ArrayIndex = 38
+                        ArrayIndex = GlobalConst.StartLower
                     End If
 
                     DrewSomething = True
@@ -1405,9 +1405,9 @@ Friend Class GraphWind
     ''' nothing there.
     ''' </summary>
     Private Sub ResetLimits()
-        For i As Integer = 6 To 69
-            Pesgo1.PeAnnotation.Graph.X(i) = -999
-            Pesgo1.PeAnnotation.Graph.Y(i) = -999
+        For i As Integer = GlobalConst.StartUpper To GlobalConst.EndLower
+            Pesgo1.PeAnnotation.Graph.X(i) = GlobalConst.ProENull
+            Pesgo1.PeAnnotation.Graph.Y(i) = GlobalConst.ProENull
             Pesgo1.PeAnnotation.Graph.Text(i) = ""
             Pesgo1.PeAnnotation.Graph.Color(i) = Color.Red
             Pesgo1.PeAnnotation.Graph.Type(i) = 0
@@ -1757,7 +1757,7 @@ Friend Class GraphWind
         Dim LimitNum As Integer = 0
         Dim TempX, TempY As Double
 
-        Pesgo1.PeAnnotation.Table.Working = 1
+        Pesgo1.PeAnnotation.Table.Working = GlobalConst.LimitDef_Table
         Pesgo1.PeAnnotation.Table.Show = False
 
         For LimitNum = 0 To 1
@@ -1789,11 +1789,11 @@ Friend Class GraphWind
                         ' Only the first relative Y point triggers the reference text, and the
                         ' loop then stops.
                         If G_Options.LStored(LimitNum).Yrel(j) Then 'next to actual point in the abs and rel case
-                            If G_Options.MeasClass = 2 Then
-                                TempY = Convert.U1toU2(G_Options.LStored(LimitNum).RefY, 0, 0, 0, 0)
+                            If G_Options.MeasClass = GlobalConst.ID_ClassSpecAn Then
+                                TempY = Convert.U1toU2(G_Options.LStored(LimitNum).RefY, GlobalConst.ID_dBm, GlobalConst.ID_dBm, 0, 0)
                                 Msg = Msg & ", " & TempY & " dBm"
                             Else
-                                TempY = Convert.U1toU2(G_Options.LStored(LimitNum).RefY, 22, 22, 0, 0)
+                                TempY = Convert.U1toU2(G_Options.LStored(LimitNum).RefY, GlobalConst.ID_RLdB, GlobalConst.ID_RLdB, 0, 0)
                                 Msg = Msg & ", " & TempY & " dB"
                             End If
                             DrawRefPoint(TempX, TempY)
@@ -1803,11 +1803,11 @@ Friend Class GraphWind
                 Else
                     For j = 0 To G_Options.LStored(LimitNum).NumPoints
                         If G_Options.LStored(LimitNum).Yrel(j) Then
-                            If G_Options.MeasClass = 2 Then
-                                TempY = Convert.U1toU2(G_Options.LStored(LimitNum).RefY, 0, 0, 0, 0)
+                            If G_Options.MeasClass = GlobalConst.ID_ClassSpecAn Then
+                                TempY = Convert.U1toU2(G_Options.LStored(LimitNum).RefY, GlobalConst.ID_dBm, GlobalConst.ID_dBm, 0, 0)
                                 Msg = Msg & "Reference: " & TempY & " dBm"
                             Else
-                                TempY = Convert.U1toU2(G_Options.LStored(LimitNum).RefY, 22, 22, 0, 0)
+                                TempY = Convert.U1toU2(G_Options.LStored(LimitNum).RefY, GlobalConst.ID_RLdB, GlobalConst.ID_RLdB, 0, 0)
                                 Msg = Msg & "Reference: " & TempY & " dB"
                             End If
                             ' With absolute X and relative Y, RefX is set to the middle of the
@@ -1960,7 +1960,7 @@ Friend Class GraphWind
         PlotsAndLabels_Smith()
 
         For i = 0 To G_Options.NumTraces
-            SingleDatum = Convert.BatchConvert(G_Traces(i).Mag, G_Options.RawDataUnits, 23, 0, 0)
+            SingleDatum = Convert.BatchConvert(G_Traces(i).Mag, G_Options.RawDataUnits, GlobalConst.ID_Rho, 0, 0)
 
             For j = 0 To G_Traces(i).Points
                 ' Math.Cos and Math.Sin take radians, so Phase is used as radians.
@@ -1978,8 +1978,8 @@ Friend Class GraphWind
 
             'Extend traces to full number of points, set to nulls
             For j = G_Traces(i).Points + 1 To G_Options.GraphPoints
-                Pepso1.PeData.Xii(i, j) = -999
-                Pepso1.PeData.Yii(i, j) = -999
+                Pepso1.PeData.Xii(i, j) = GlobalConst.ProENull
+                Pepso1.PeData.Yii(i, j) = GlobalConst.ProENull
             Next
         Next
 
@@ -2007,8 +2007,8 @@ Friend Class GraphWind
         Pepso1.PeData.UsingXDataii = True
         Pepso1.PeData.UsingYDataii = True
         Pepso1.PePlot.Option.NullDataGaps = False
-        Pepso1.PeData.NullDataValue = -999
-        Pepso1.PeData.NullDataValueX = -999
+        Pepso1.PeData.NullDataValue = GlobalConst.ProENull
+        Pepso1.PeData.NullDataValueX = GlobalConst.ProENull
 
         ' TEXT
         Pepso1.PeAnnotation.Show = False
@@ -2147,7 +2147,7 @@ Friend Class GraphWind
     ''' </summary>
     Friend Sub OpenDTF_Sub()
         'open the dtf wizard
-        If (G_Options.MeasID <> 1) AndAlso (G_Options.MeasID <> 2) AndAlso (G_Options.MeasID <> 3) Then
+        If (G_Options.MeasID <> GlobalConst.ID_Match) AndAlso (G_Options.MeasID <> GlobalConst.ID_DTF) AndAlso (G_Options.MeasID <> GlobalConst.ID_Cable) Then
             MsgBox("Void error")
             Exit Sub
         End If
@@ -2196,7 +2196,7 @@ Friend Class GraphWind
 
             ' Distances are recomputed only while the window shows DTF. Otherwise only the cable
             ' settings are saved.
-            If G_Options.MeasID = 2 Then
+            If G_Options.MeasID = GlobalConst.ID_DTF Then
                 Dim Transformer As New DTF_Transform
                 Dim Local_DTF As New DTFStruct
 
@@ -2343,7 +2343,7 @@ Friend Class GraphWind
         If PermFreq < 0 Then PermFreq = 0
 
         'Find next available marker
-        For j = 0 To 5
+        For j = 0 To GlobalConst.EndMarker
             ' The new marker takes the lowest free slot.
             If G_Options.MState(j) = False Then
                 Mnum = j
@@ -2381,7 +2381,7 @@ Friend Class GraphWind
         If G_Options.LState(UpDown) Then
             ''display limit
             'make sure there is room
-            If G_Options.LStored(UpDown).NumPoints = 29 Then
+            If G_Options.LStored(UpDown).NumPoints = GlobalConst.NumLimitPoints Then
                 MsgBox("This limit line is full!", MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
@@ -2446,9 +2446,9 @@ Friend Class GraphWind
         Select Case Index
             ' Erasing any point of a limit switches off that whole limit. Markers are switched off
             ' one at a time.
-            Case 0 To 5 'Marker
+            Case GlobalConst.StartMarker To GlobalConst.EndMarker 'Marker
                 G_Options.MState(Index) = False
-            Case 6 To 37 'Upper limit
+            Case GlobalConst.StartUpper To GlobalConst.EndUpper 'Upper limit
                 G_Options.LState(0) = False
             Case Else ' Lower limit
                 G_Options.LState(1) = False
@@ -2481,7 +2481,7 @@ Friend Class GraphWind
         Ymax = Power + (Factor / 2)
 
         'check everything for zoom in and out ability
-        If Xmin < 0 AndAlso Xmax > 10000 Then
+        If Xmin < GlobalConst.GlobalMinFreq AndAlso Xmax > GlobalConst.GlobalMaxFreq Then
             ' The new range would overrun both 0 and 10000, so the zoom is refused instead of
             ' clamped.
             MsgBox("Can't zoom out any further!", MsgBoxStyle.Exclamation)
@@ -2489,10 +2489,10 @@ Friend Class GraphWind
         End If
         ' X is clamped to 0..10000. The width is measured again after clamping, so a clamped
         ' zoom-out can come out narrower than doubled.
-        If Xmin < 0 Then Xmin = 0
-        If Xmin > 10000 Then Xmin = 10000
-        If Xmax < 0 Then Xmax = 0
-        If Xmax > 10000 Then Xmax = 10000
+        If Xmin < GlobalConst.GlobalMinFreq Then Xmin = GlobalConst.GlobalMinFreq
+        If Xmin > GlobalConst.GlobalMaxFreq Then Xmin = GlobalConst.GlobalMaxFreq
+        If Xmax < GlobalConst.GlobalMinFreq Then Xmax = GlobalConst.GlobalMinFreq
+        If Xmax > GlobalConst.GlobalMaxFreq Then Xmax = GlobalConst.GlobalMaxFreq
 
         Length = Xmax - Xmin
         ' The smallest point spacing over all traces sets the minimum width. Example: a 100 MHz
@@ -2611,10 +2611,10 @@ Friend Class GraphWind
                 MainForm.DragNum = e.AnnotationIndex
                 'choose type of click/drag
                 Select Case e.AnnotationIndex
-                    Case 0 To 5 ' Markers
+                    Case GlobalConst.StartMarker To GlobalConst.EndMarker ' Markers
                         Me.Cursor = MyMarkerCursor
                         MainForm.DragType = 2 'Marker
-                    Case 6 To 37 'Upper Limits
+                    Case GlobalConst.StartUpper To GlobalConst.EndUpper 'Upper Limits
                         Me.Cursor = MyLimitCursor
                         MainForm.DragType = 0 'Upper Limit
                     Case Else 'Lower Limits
@@ -2781,7 +2781,7 @@ Friend Class GraphWind
                     Me.Cursor = MyMarkerCursor
                 Else
                     ' Another window accepts a marker only if it has a free marker slot.
-                    For i = 0 To 5
+                    For i = 0 To GlobalConst.EndMarker
                         If G_Options.MState(i) = False Then
                             HasFreeSlot = True
                             Exit For
@@ -2878,7 +2878,7 @@ Friend Class GraphWind
                         ' takes the first free slot, which DragEnter guaranteed exists.
                         FreeSlot = MainForm.DragNum
                     Else
-                        For Slot = 0 To 5
+                        For Slot = 0 To GlobalConst.EndMarker
                             If Not G_Options.MState(Slot) Then
                                 FreeSlot = Slot
                                 Exit For
@@ -2939,9 +2939,9 @@ Friend Class GraphWind
             'get the value at point clicked
             'ActualIndex has already been reset to the index point of the limit line
             If LineCount = 0 Then
-                ActualIndex = RawIndex - 6
+                ActualIndex = RawIndex - GlobalConst.StartUpper
             Else
-                ActualIndex = RawIndex - 38
+                ActualIndex = RawIndex - GlobalConst.StartLower
             End If
 
             'get unmodified raw value at click
@@ -3040,9 +3040,9 @@ Friend Class GraphWind
 
         G_Options.LStored(LineCount).Custom = True
         If LineCount = 0 Then
-            ActualIndex = RawIndex - 6
+            ActualIndex = RawIndex - GlobalConst.StartUpper
         Else
-            ActualIndex = RawIndex - 38
+            ActualIndex = RawIndex - GlobalConst.StartLower
         End If
 
         Select Case LimitCase
@@ -3330,7 +3330,7 @@ Friend Class GraphWind
             ' below can occur, and Cancel goes to Case Else.
             Select Case MsgBox("Do you want to save the changes to " & G_Options.FileName & "?", MsgBoxStyle.Critical Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.OkCancel Or MsgBoxStyle.Question)
                 Case MsgBoxResult.Yes
-                    Saved = MainForm.SaveOne(G_Options.FileName, Me, 5)
+                    Saved = MainForm.SaveOne(G_Options.FileName, Me, GlobalConst.Const_LatestFormatRev)
                     If Not Saved Then Throw New Exception
 
                 Case MsgBoxResult.No
@@ -3355,7 +3355,7 @@ Friend Class GraphWind
         Dim Old_Name As String
         Dim Count As Integer
         Dim Local_TraceArray() As SingleTrace
-        Dim Holder As New System.Text.StringBuilder("", 18000)
+        Dim Holder As New System.Text.StringBuilder("", GlobalConst.Const_TraceFileSize)
         Dim Local_Success As Boolean
         Dim Saved_String As String
 

@@ -145,11 +145,11 @@ Partial Class MainForm
         Dim NewOptions As New GraphOptions
         CopyClass(NewOptions, Graph.G_Options)
         If sender Is MatchButton OrElse sender Is MatchToolStripMenuItem Then
-            NewOptions.MeasID = 1
+            NewOptions.MeasID = GlobalConst.ID_Match
         ElseIf sender Is DTFButton OrElse sender Is DTFToolStripMenuItem Then
-            NewOptions.MeasID = 2
+            NewOptions.MeasID = GlobalConst.ID_DTF
         Else
-            NewOptions.MeasID = 3
+            NewOptions.MeasID = GlobalConst.ID_Cable
         End If
         NewOptions.Xauto = True
         Graph.UserSettings(NewOptions)
@@ -181,7 +181,7 @@ Partial Class MainForm
         Next
         IO.File.WriteAllLines(ProgramDataDir & MyPCToolDir & "\My Lists\AntennaTypeSettings.csv", Lines)
         If Graph Is Nothing OrElse Editor.CurrentAntennaName Is Nothing Then Exit Sub
-        If Graph.G_Options.MeasID <> 29 Then Exit Sub
+        If Graph.G_Options.MeasID <> GlobalConst.ID_FieldStr Then Exit Sub
         Dim Chosen() As SingleTrace = {New SingleTrace}
         CopyClass(Chosen(0), Graph(0))
         Chosen(0).MeasString1 = Editor.CurrentAntennaName

@@ -168,7 +168,7 @@ Partial Class OptionWind
                 RefXBox.Text = O_Limit(LimitIndex).RefX.ToString("G")
             End If
 
-            For J = 0 To 29
+            For J = 0 To GlobalConst.NumLimitPoints
                 ' RefY is filled in at most once. After the first relative point sets it, RefY is
                 ' no longer below -998 and later points skip this.
                 If O_Limit(LimitIndex).Yrel(J) = True AndAlso O_Limit(LimitIndex).RefY < -998 Then 'rel and no ref
@@ -202,7 +202,7 @@ Partial Class OptionWind
                 If TempDouble < -998 Then
                     'trying to delete reference point, check for relative
                     'stuff that will need that reference point later
-                    For I = 0 To 29
+                    For I = 0 To GlobalConst.NumLimitPoints
                         ' Relative powers are stored as offsets from RefY. Clearing RefY while any
                         ' of the 30 points is relative would leave those offsets with nothing to
                         ' add to.
@@ -294,7 +294,7 @@ Partial Class OptionWind
                 ' above before this runs. For example, with RefX 150 an absolute point at 175
                 ' becomes 25. Empty points (the -21000 marker) are skipped so they are not turned
                 ' into real values.
-                For I = 0 To 29
+                For I = 0 To GlobalConst.NumLimitPoints
                     If O_Limit(LimitIndex).X(I) >= -20999 Then
                         O_Limit(LimitIndex).X(I) -= O_Limit(LimitIndex).RefX
                         O_Limit(LimitIndex).X(I) = RoundRelativeFreq(O_Limit(LimitIndex).X(I))
@@ -308,7 +308,7 @@ Partial Class OptionWind
 
                 ' This reverses the subtraction: with RefX 150, a relative point of 25 becomes 175
                 ' and is rounded as an absolute frequency.
-                For I = 0 To 29
+                For I = 0 To GlobalConst.NumLimitPoints
                     If O_Limit(LimitIndex).X(I) >= -20999 Then
                         O_Limit(LimitIndex).X(I) += O_Limit(LimitIndex).RefX
                         O_Limit(LimitIndex).X(I) = FreqRound(O_Limit(LimitIndex).X(I))
@@ -318,8 +318,8 @@ Partial Class OptionWind
         End If
 
         'now, display
-        Dim StartNum As Integer = LimitPage * 5
-        Dim EndNum As Integer = StartNum + 5 - 1
+        Dim StartNum As Integer = LimitPage * GlobalConst.LimitPerPage
+        Dim EndNum As Integer = StartNum + GlobalConst.LimitPerPage - 1
         Dim J As Integer = 0
 
         For I = StartNum To EndNum Step 1
@@ -349,7 +349,7 @@ Partial Class OptionWind
 
         If YLimRawUnits.Checked = True Then
             ' RawDataUnits 0 is labelled dBm and any other raw unit dB.
-            If O_Options.RawDataUnits = 0 Then
+            If O_Options.RawDataUnits = GlobalConst.ID_dBm Then
                 LimYLabel.Text = "Y (dBm)"
             Else
                 LimYLabel.Text = "Y (dB)"
@@ -357,17 +357,17 @@ Partial Class OptionWind
         Else
             ' Unit codes not listed here leave the label as it was.
             Select Case O_Options.Units
-                Case 8 'dbuv
+                Case GlobalConst.ID_dBuV 'dbuv
                     LimYLabel.Text = "Y (dBuV)"
-                Case 9 'dbmv
+                Case GlobalConst.ID_dBmV 'dbmv
                     LimYLabel.Text = "Y (dBmV)"
-                Case 10 'dbv
+                Case GlobalConst.ID_dBV 'dbv
                     LimYLabel.Text = "Y (dBV)"
-                Case 21 'vswr
+                Case GlobalConst.ID_VSWR 'vswr
                     LimYLabel.Text = "Y (VSWR)"
-                Case 23 'rho
+                Case GlobalConst.ID_Rho 'rho
                     LimYLabel.Text = "Y (Rho)"
-                Case 24, 25 'rawpower
+                Case GlobalConst.MatchEff, GlobalConst.ReflectPercent 'rawpower
                     LimYLabel.Text = "Y (%)"
 
             End Select
@@ -388,7 +388,7 @@ Partial Class OptionWind
         If Trim(LBox.Text) = "" Then
             ' -21000 marks an empty X point. Tests use < -20999 so they never depend on an exact
             ' floating-point match.
-            O_Limit(LimitIndex).X(Point) = -21000
+            O_Limit(LimitIndex).X(Point) = GlobalConst.XNull
             ' A point without an X value cannot stay enabled. This re-raises the LimEn handler,
             ' which records the disabled state.
             LCheck.Checked = False
@@ -455,14 +455,14 @@ Partial Class OptionWind
 
         If Trim(LBox.Text) = "" Then
             ' -999 marks an empty Y point. Tests use < -998 for the same reason as the X marker.
-            O_Limit(LimitIndex).Y(Point) = -999
+            O_Limit(LimitIndex).Y(Point) = GlobalConst.ProENull
             LCheck.Checked = False
         Else
             Try
                 Value = Double.Parse(LBox.Text, Globalization.NumberStyles.Any)
 
-                If Value < -500 Then
-                    MsgBox("Value must be greater than " & -500 & " dBm", MsgBoxStyle.Exclamation)
+                If Value < GlobalConst.MinPowerdBm Then
+                    MsgBox("Value must be greater than " & GlobalConst.MinPowerdBm & " dBm", MsgBoxStyle.Exclamation)
                     Throw New Exception("Value out of range")
                 End If
 
@@ -702,7 +702,7 @@ Partial Class OptionWind
     Private Sub SetCustomWarning(ByVal Custom As Boolean)
         ' The warning text appears only when MeasClass is 2. The Custom flag is stored in every
         ' case.
-        If O_Options.MeasClass = 2 AndAlso Custom <> False Then 'if sweep and true
+        If O_Options.MeasClass = GlobalConst.ID_ClassSpecAn AndAlso Custom <> False Then 'if sweep and true
             CustomWarning.Text = "Custom Limit Line"
         Else
             CustomWarning.Text = ""

@@ -30,8 +30,8 @@ Partial Friend Class OptionWind
                 NameEditBox.Text &= Legends(CurrentTrace) & vbCrLf
             Next
 
-            If .MeasID = 2 Then
-                If .DistanceUnits = 1 Then
+            If .MeasID = GlobalConst.ID_DTF Then
+                If .DistanceUnits = GlobalConst.ID_Meters Then
                     Xunits.Text = "m"
                 Else
                     Xunits.Text = "ft"
@@ -64,7 +64,7 @@ Partial Friend Class OptionWind
             OffsetBox.Text = Offsets(.ActiveTraceNum).ToString("G")
 
             Select Case .MeasClass
-                Case 2
+                Case GlobalConst.ID_ClassSpecAn
                     PickUnit1.Visible = True
                     PickUnit1.Text = "dBm"
                     PickUnit2.Visible = True
@@ -80,24 +80,24 @@ Partial Friend Class OptionWind
 
                     ' Unit codes not listed here select the first option.
                     Select Case .Units
-                        Case 0
+                        Case GlobalConst.ID_dBm
                             PickUnit1.Checked = True
-                        Case 6
+                        Case GlobalConst.ID_W
                             PickUnit2.Checked = True
-                        Case 8
+                        Case GlobalConst.ID_dBuV
                             PickUnit4.Checked = True
-                        Case 9
+                        Case GlobalConst.ID_dBmV
                             PickUnit5.Checked = True
-                        Case 10
+                        Case GlobalConst.ID_dBV
                             PickUnit6.Checked = True
-                        Case 16
+                        Case GlobalConst.ID_V
                             PickUnit3.Checked = True
                         Case Else
                             PickUnit1.Checked = True
                     End Select
-                Case 1
+                Case GlobalConst.ID_ClassVNA
                     Select Case .MeasID
-                        Case 1, 2, 3
+                        Case GlobalConst.ID_Match, GlobalConst.ID_DTF, GlobalConst.ID_Cable
                             PickUnit1.Visible = True
                             PickUnit1.Text = "Return Loss dB"
                             PickUnit2.Visible = True
@@ -108,7 +108,7 @@ Partial Friend Class OptionWind
                             PickUnit4.Text = "Match Eff %"
                             PickUnit5.Visible = True
                             PickUnit5.Text = "Reflect %"
-                            If .MeasID <> 2 Then
+                            If .MeasID <> GlobalConst.ID_DTF Then
                                 PickUnit6.Visible = True
                                 PickUnit6.Text = "Cable Loss dB"
                             Else
@@ -116,22 +116,22 @@ Partial Friend Class OptionWind
                             End If
 
                             Select Case .Units
-                                Case 22
+                                Case GlobalConst.ID_RLdB
                                     PickUnit1.Checked = True
-                                Case 21
+                                Case GlobalConst.ID_VSWR
                                     PickUnit2.Checked = True
-                                Case 23
+                                Case GlobalConst.ID_Rho
                                     PickUnit3.Checked = True
-                                Case 24
+                                Case GlobalConst.MatchEff
                                     PickUnit4.Checked = True
-                                Case 25
+                                Case GlobalConst.ReflectPercent
                                     PickUnit5.Checked = True
-                                Case 299
+                                Case GlobalConst.ID_CableLossdB
                                     PickUnit6.Checked = True
                                 Case Else
                                     PickUnit1.Checked = True
                             End Select
-                        Case 4
+                        Case GlobalConst.ID_Gain
                             PickUnit1.Visible = True
                             PickUnit1.Text = "Gain/Loss dB"
                             PickUnit2.Visible = False
@@ -170,7 +170,7 @@ Partial Friend Class OptionWind
             Dim OldRLimitName As String = ""
 
             Select Case .MeasClass
-                Case 1
+                Case GlobalConst.ID_ClassVNA
                     PredefLimitList.Items.Insert(0, "")
                     PredefLabel.Visible = False
                     PredefLimitList.Visible = False
@@ -185,19 +185,19 @@ Partial Friend Class OptionWind
                     Yrel_Box5.Visible = False
 
                     Select Case .MeasID
-                        Case 1, 3
+                        Case GlobalConst.ID_Match, GlobalConst.ID_Cable
                             RefInstruction1.Text = "Relative limit points are all relative"
                             RefInstruction2.Text = "to this frequency."
                             YlimUnits_Label.Visible = True
                             YLimRawUnits.Visible = True
                             YlimDisplayUnits.Visible = True
-                        Case 4
+                        Case GlobalConst.ID_Gain
                             RefInstruction1.Text = "Relative limit points are all relative"
                             RefInstruction2.Text = "to this frequency."
                             YlimUnits_Label.Visible = False
                             YLimRawUnits.Visible = False
                             YlimDisplayUnits.Visible = False
-                        Case 2
+                        Case GlobalConst.ID_DTF
                             RefInstruction1.Visible = False
                             RefInstruction2.Visible = False
                             RefXBox.Visible = False
@@ -208,7 +208,7 @@ Partial Friend Class OptionWind
                             YLimRawUnits.Visible = True
                             YlimDisplayUnits.Visible = True
 
-                            If .DistanceUnits = 1 Then
+                            If .DistanceUnits = GlobalConst.ID_Meters Then
                                 LimXLabel.Text = "X (m)"
                                 MLocLabel.Text = "Dist (m)"
                             Else
@@ -216,7 +216,7 @@ Partial Friend Class OptionWind
                                 MLocLabel.Text = "Dist (ft)"
                             End If
                     End Select
-                Case 2
+                Case GlobalConst.ID_ClassSpecAn
                     RefYLabel.Text = "dBm"
                     Yrel_Label2.Text = "power?"
                     PredefLimitList.Items.Insert(0, "")
@@ -254,7 +254,7 @@ Partial Friend Class OptionWind
             ' For these measurements the first marker rows display fixed bandwidth or channel
             ' values, so they are disabled instead of hidden.
             Select Case .MeasID
-                Case 21
+                Case GlobalConst.ID_OccBW
                     FreqBoxM1.Enabled = False
                     FreqBoxM2.Enabled = False
                     VisCheckM1.Enabled = False
@@ -265,7 +265,7 @@ Partial Friend Class OptionWind
                     DeltaBoxM2.Enabled = False
                     LabelM1.Text = "BW 1:"
                     LabelM2.Text = "BW 2:"
-                Case 22
+                Case GlobalConst.ID_ChanPow
                     FreqBoxM1.Enabled = False
                     FreqBoxM2.Enabled = False
                     VisCheckM1.Enabled = False
@@ -276,7 +276,7 @@ Partial Friend Class OptionWind
                     DeltaBoxM2.Enabled = False
                     LabelM1.Text = "Chan Start:"
                     LabelM2.Text = "Chan Stop:"
-                Case 23
+                Case GlobalConst.ID_AdjChanPow
                     FreqBoxM1.Enabled = False
                     FreqBoxM2.Enabled = False
                     VisCheckM1.Enabled = False
@@ -307,13 +307,13 @@ Partial Friend Class OptionWind
                     DeltaBoxM6.Enabled = False
                     LabelM5.Text = "High Chan:"
                     LabelM6.Text = "High Chan:"
-                Case 27
+                Case GlobalConst.ID_CarToInt
                     ' Do Nothing
-                Case 28
+                Case GlobalConst.ID_TimeDom
                     MLocLabel.Text = "Time (s)"
                     LimXLabel.Text = "X Value (s)"
                     Xunits.Text = "sec"
-                Case 29
+                Case GlobalConst.ID_FieldStr
                     PickUnit1.Text = "dBm/m"
                     PickUnit2.Text = "Watts/m"
                     PickUnit3.Text = "Volts/m"
@@ -392,7 +392,7 @@ Partial Friend Class OptionWind
             If IsNothing(LimitMask(MaskNumber)) Then
                 ' When slot 0 is empty it gets a flat "Line" mask from X -10000 to 0 at Y 0, and
                 ' the masks from the file then start at index 1.
-                LimitMask(MaskNumber) = New LimitDef(29)
+                LimitMask(MaskNumber) = New LimitDef(GlobalConst.NumLimitPoints)
                 '
                 ' Create Line
                 '
@@ -434,7 +434,7 @@ Partial Friend Class OptionWind
                     PredefLimitList.Items.Add(TempString(0))                ' Type Name
 
                     If IsNothing(LimitMask(MaskNumber)) Then
-                        LimitMask(MaskNumber) = New LimitDef(29)
+                        LimitMask(MaskNumber) = New LimitDef(GlobalConst.NumLimitPoints)
                     End If
                     LimitMask(MaskNumber).Custom = False
                     LimitMask(MaskNumber).Xrel = True
@@ -490,7 +490,7 @@ Partial Friend Class OptionWind
                     End If
 
                     MaskNumber += 1
-                    If MaskNumber > 100 Then
+                    If MaskNumber > GlobalConst.NumLimitMasks Then
                         PredefLimitList.Items.Add("Limit Mask Number(100) exceeded.")
                     End If
 
@@ -654,15 +654,15 @@ Partial Friend Class OptionWind
         Dim I, LineNum As Integer
 
         For LineNum = 0 To 1
-            For I = 0 To 29
+            For I = 0 To GlobalConst.NumLimitPoints
                 If LimEnState(LineNum, I) Then
                     ' -21000 and -999 are the empty markers for X and Y. The thresholds sit just
                     ' above them to allow for floating-point error. Any point at or below a marker
                     ' is disabled.
                     If O_Limit(LineNum).X(I) < -20999 Or O_Limit(LineNum).Y(I) < -998 Then
                         LimEnState(LineNum, I) = False
-                        O_Limit(LineNum).X(I) = -21000
-                        O_Limit(LineNum).Y(I) = -999
+                        O_Limit(LineNum).X(I) = GlobalConst.XNull
+                        O_Limit(LineNum).Y(I) = GlobalConst.ProENull
 
                     Else
                         ' Relative and absolute X values are rounded by different routines, so
@@ -675,8 +675,8 @@ Partial Friend Class OptionWind
 
                     End If
                 Else
-                    O_Limit(LineNum).X(I) = -21000
-                    O_Limit(LineNum).Y(I) = -999
+                    O_Limit(LineNum).X(I) = GlobalConst.XNull
+                    O_Limit(LineNum).Y(I) = GlobalConst.ProENull
 
                 End If
             Next I
@@ -692,7 +692,7 @@ Partial Friend Class OptionWind
         For LineNum = 0 To 1
             If O_Options.LState(LineNum) Then
                 LineState = False
-                For I = 0 To 29
+                For I = 0 To GlobalConst.NumLimitPoints
                     If LimEnState(LineNum, I) Then
                         LineState = True
                         Exit For
@@ -709,7 +709,7 @@ Partial Friend Class OptionWind
         Dim I, NumPoints As Integer
 
         NumPoints = -1
-        Dim LimitDef As New LimitDef(29)
+        Dim LimitDef As New LimitDef(GlobalConst.NumLimitPoints)
         LimitDef.Custom = O_Limit(LineNum).Custom
         LimitDef.Name = O_Limit(LineNum).Name
         LimitDef.RefX = O_Limit(LineNum).RefX
@@ -720,7 +720,7 @@ Partial Friend Class OptionWind
         ' Only enabled points are copied, in order. For example, enabled slots 0, 3 and 7 become
         ' points 0, 1 and 2 with NumPoints 2. NumPoints would be -1 with none enabled, but lines
         ' without enabled points were already turned off.
-        For I = 0 To 29
+        For I = 0 To GlobalConst.NumLimitPoints
             If LimEnState(LineNum, I) Then
                 NumPoints += 1
                 LimitDef.X(NumPoints) = O_Limit(LineNum).X(I)

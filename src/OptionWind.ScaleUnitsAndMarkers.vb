@@ -20,8 +20,8 @@ Partial Friend Class OptionWind
 		O_Limit(LineNum).Yrel(BlockStart) = False
 		O_Limit(LineNum).Y(BlockStart) = Y
 		For i = BlockStart + 1 To BlockEnd
-			O_Limit(LineNum).X(i) = -21000
-			O_Limit(LineNum).Y(i) = -999
+			O_Limit(LineNum).X(i) = GlobalConst.XNull
+			O_Limit(LineNum).Y(i) = GlobalConst.ProENull
 			O_Limit(LineNum).Yrel(i) = False
 		Next i
 	End Sub
@@ -36,8 +36,8 @@ Partial Friend Class OptionWind
 		O_Limit(LineNum).Y(BlockStart) = Ymin
 		O_Limit(LineNum).Y(BlockStart + 1) = Ymax
 		For i = BlockStart + 2 To BlockEnd
-			O_Limit(LineNum).X(i) = -21000
-			O_Limit(LineNum).Y(i) = -999
+			O_Limit(LineNum).X(i) = GlobalConst.XNull
+			O_Limit(LineNum).Y(i) = GlobalConst.ProENull
 			O_Limit(LineNum).Yrel(i) = False
 		Next i
 	End Sub
@@ -90,7 +90,7 @@ Partial Friend Class OptionWind
 		Dim i As Integer
 		' Covers 30 points, which is six pages of five. A point is enabled only if neither its X
 		' nor its Y is the empty marker.
-		For i = 0 To 29
+		For i = 0 To GlobalConst.NumLimitPoints
 			LimEnState(LineNum, i) = True 'load enstate array
 			If (O_Limit(LineNum).X(i) < -20999) Then LimEnState(LineNum, i) = False
 			If (O_Limit(LineNum).Y(i) < -998) Then LimEnState(LineNum, i) = False
@@ -123,38 +123,38 @@ Partial Friend Class OptionWind
 		End If
 		LimitNameBox.Text = O_Limit(LimitIndex).Name
 		Select Case O_Options.MeasClass
-			Case 2
+			Case GlobalConst.ID_ClassSpecAn
 				YLimRawUnits.Text = "dBm"
 				LimYLabel.Text = "Y (dBm)"
 				Select Case O_Options.Units
-					Case 0, 6, 16
+					Case GlobalConst.ID_dBm, GlobalConst.ID_W, GlobalConst.ID_V
 						YlimDisplayUnits.Visible = False
-					Case 8
+					Case GlobalConst.ID_dBuV
 						YlimDisplayUnits.Text = "dBuV"
 						YlimDisplayUnits.Visible = True
-					Case 9
+					Case GlobalConst.ID_dBmV
 						YlimDisplayUnits.Text = "dBmV"
 						YlimDisplayUnits.Visible = True
-					Case 10
+					Case GlobalConst.ID_dBV
 						YlimDisplayUnits.Text = "dBV"
 						YlimDisplayUnits.Visible = True
 				End Select
-			Case 1
+			Case GlobalConst.ID_ClassVNA
 				YLimRawUnits.Text = "dB"
 				LimYLabel.Text = "Y (dB)"
 				Select Case O_Options.Units
-					Case 22, 20, 299, 298
+					Case GlobalConst.ID_RLdB, GlobalConst.ID_GenericdB, GlobalConst.ID_CableLossdB, GlobalConst.ID_GaindB
 						YlimDisplayUnits.Visible = False
-					Case 21
+					Case GlobalConst.ID_VSWR
 						YlimDisplayUnits.Text = "VSWR"
 						YlimDisplayUnits.Visible = True
-					Case 23
+					Case GlobalConst.ID_Rho
 						YlimDisplayUnits.Text = "Rho"
 						YlimDisplayUnits.Visible = True
-					Case 24
+					Case GlobalConst.MatchEff
 						YlimDisplayUnits.Text = "Match %"
 						YlimDisplayUnits.Visible = True
-					Case 25
+					Case GlobalConst.ReflectPercent
 						YlimDisplayUnits.Text = "Reflect %"
 						YlimDisplayUnits.Visible = True
 				End Select
@@ -206,7 +206,7 @@ Partial Friend Class OptionWind
 		Next i
 	End Sub
 	Private Function WhatIndex(ByVal Page As Integer, ByVal Line As Integer) As Integer
-		WhatIndex = (Page * 5) + Line
+		WhatIndex = (Page * GlobalConst.LimitPerPage) + Line
 	End Function
 
 	''' <summary>
@@ -363,7 +363,7 @@ Partial Friend Class OptionWind
 
 	''' <summary>The button of Units: PickUnit1 to PickUnit6 hold the units in the order OpenFromGraphWind names them.</summary>
 	Private Function UnitButton(ByVal Units As Integer) As RadioButton
-		Return UnitsGroupBox.Controls.Item("PickUnit" & CStr(Array.IndexOf(If(O_Options.MeasClass = 1, {22, 21, 23, 24, 25, 299}, {0, 6, 16, 8, 9, 10}), Units) + 1))
+		Return UnitsGroupBox.Controls.Item("PickUnit" & CStr(Array.IndexOf(If(O_Options.MeasClass = GlobalConst.ID_ClassVNA, {22, 21, 23, 24, 25, 299}, {0, 6, 16, 8, 9, 10}), Units) + 1))
 	End Function
 
 	Private Sub PickUnits_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles PickUnit1.CheckedChanged, PickUnit2.CheckedChanged, PickUnit3.CheckedChanged, PickUnit4.CheckedChanged, PickUnit5.CheckedChanged, PickUnit6.CheckedChanged
@@ -383,22 +383,22 @@ Partial Friend Class OptionWind
 		' CheckedChanged fires for both the button being cleared and the one being set. Loading
 		' also suppresses all of this while the form fills its controls.
 		If (Loading = False) Then
-			If (O_Options.MeasClass = 1) Then 'logmag
+			If (O_Options.MeasClass = GlobalConst.ID_ClassVNA) Then 'logmag
 				If (PickUnit1.Checked) Then
-					NewUnits = 22
+					NewUnits = GlobalConst.ID_RLdB
 				ElseIf (PickUnit2.Checked) Then
-					NewUnits = 21
+					NewUnits = GlobalConst.ID_VSWR
 				ElseIf (PickUnit3.Checked) Then
-					NewUnits = 23
+					NewUnits = GlobalConst.ID_Rho
 				ElseIf (PickUnit4.Checked) Then
-					NewUnits = 24
+					NewUnits = GlobalConst.MatchEff
 				ElseIf (PickUnit5.Checked) Then
-					NewUnits = 25
+					NewUnits = GlobalConst.ReflectPercent
 				ElseIf (PickUnit6.Checked) Then
 					' Only this unit uses MeasID 3. Choosing any other log-mag unit below sets
 					' MeasID back to 1.
-					NewUnits = 299
-					O_Options.MeasID = 3
+					NewUnits = GlobalConst.ID_CableLossdB
+					O_Options.MeasID = GlobalConst.ID_Cable
 				Else
 					MsgBox("Error 3080", MsgBoxStyle.OkOnly)
 					Loading = True
@@ -406,22 +406,22 @@ Partial Friend Class OptionWind
 					Loading = False
 					Exit Sub
 				End If
-				If ((O_Options.MeasID = 3) And (NewUnits <> 299)) Then
-					O_Options.MeasID = 1
+				If ((O_Options.MeasID = GlobalConst.ID_Cable) And (NewUnits <> GlobalConst.ID_CableLossdB)) Then
+					O_Options.MeasID = GlobalConst.ID_Match
 				End If
 			Else 'powermeter
 				If PickUnit1.Checked Then
-					NewUnits = 0
+					NewUnits = GlobalConst.ID_dBm
 				ElseIf PickUnit2.Checked Then
-					NewUnits = 6
+					NewUnits = GlobalConst.ID_W
 				ElseIf PickUnit3.Checked Then
-					NewUnits = 16
+					NewUnits = GlobalConst.ID_V
 				ElseIf PickUnit4.Checked Then
-					NewUnits = 8
+					NewUnits = GlobalConst.ID_dBuV
 				ElseIf PickUnit5.Checked Then
-					NewUnits = 9
+					NewUnits = GlobalConst.ID_dBmV
 				ElseIf PickUnit6.Checked Then
-					NewUnits = 10
+					NewUnits = GlobalConst.ID_dBV
 				Else
 					MsgBox("Error 3090", MsgBoxStyle.OkOnly)
 					Loading = True
@@ -442,7 +442,7 @@ Partial Friend Class OptionWind
 					If ((NewYmax < -998) Or (NewYmin < -998)) Then Throw New Exception("Error 3100. Unit conversion error!")
 					' In the power meter class the new exponent comes from the larger magnitude of
 					' the two bounds. Log-mag units always use exponent 0.
-					If (O_Options.MeasClass = 2) Then
+					If (O_Options.MeasClass = GlobalConst.ID_ClassSpecAn) Then
 						TmpMax = Math.Max(Math.Abs(NewYmax), Math.Abs(NewYmin))
 						TmpExp = FindExponent(TmpMax)
 						' The prefix shown settles the exponent before the values are scaled, as when the dialog opens.
@@ -496,11 +496,11 @@ Partial Friend Class OptionWind
 				Select Case NewUnits
 					' These units have no alternative limit display, so the limit view is forced
 					' back to raw units.
-					Case 0, 6, 16 'powermeter units
+					Case GlobalConst.ID_dBm, GlobalConst.ID_W, GlobalConst.ID_V 'powermeter units
 						YlimDisplayUnits.Visible = False
 						YLimRawUnits.Checked = True
 						LimYLabel.Text = "Y (dBm)"
-					Case 8 'dbuv
+					Case GlobalConst.ID_dBuV 'dbuv
 						YlimDisplayUnits.Visible = True
 						YlimDisplayUnits.Text = "dBuV"
 						If (YLimRawUnits.Checked) Then
@@ -508,7 +508,7 @@ Partial Friend Class OptionWind
 						Else
 							LimYLabel.Text = "Y (dBuV)"
 						End If
-					Case 9 'dbmv
+					Case GlobalConst.ID_dBmV 'dbmv
 						YlimDisplayUnits.Visible = True
 						YlimDisplayUnits.Text = "dBmV"
 						If (YLimRawUnits.Checked) Then
@@ -516,7 +516,7 @@ Partial Friend Class OptionWind
 						Else
 							LimYLabel.Text = "Y (dBmV)"
 						End If
-					Case 10 'dbv
+					Case GlobalConst.ID_dBV 'dbv
 						YlimDisplayUnits.Visible = True
 						YlimDisplayUnits.Text = "dBV"
 						If (YLimRawUnits.Checked) Then
@@ -524,11 +524,11 @@ Partial Friend Class OptionWind
 						Else
 							LimYLabel.Text = "Y (dBV)"
 						End If
-					Case 22, 20, 299, 298 'logmag units
+					Case GlobalConst.ID_RLdB, GlobalConst.ID_GenericdB, GlobalConst.ID_CableLossdB, GlobalConst.ID_GaindB 'logmag units
 						YlimDisplayUnits.Visible = False
 						YLimRawUnits.Checked = True
 						LimYLabel.Text = "Y (dB)"
-					Case 21 'vswr
+					Case GlobalConst.ID_VSWR 'vswr
 						YlimDisplayUnits.Visible = True
 						YlimDisplayUnits.Text = "VSWR"
 						If (YLimRawUnits.Checked) Then
@@ -536,7 +536,7 @@ Partial Friend Class OptionWind
 						Else
 							LimYLabel.Text = "Y (VSWR)"
 						End If
-					Case 23 'rho
+					Case GlobalConst.ID_Rho 'rho
 						YlimDisplayUnits.Visible = True
 						YlimDisplayUnits.Text = "Rho"
 						If (YLimRawUnits.Checked) Then
@@ -544,7 +544,7 @@ Partial Friend Class OptionWind
 						Else
 							LimYLabel.Text = "Y (Rho)"
 						End If
-					Case 24 'match %
+					Case GlobalConst.MatchEff 'match %
 						YlimDisplayUnits.Visible = True
 						YlimDisplayUnits.Text = "Match %"
 						If (YLimRawUnits.Checked) Then
@@ -552,7 +552,7 @@ Partial Friend Class OptionWind
 						Else
 							LimYLabel.Text = "Y (%)"
 						End If
-					Case 25 'reflect %
+					Case GlobalConst.ReflectPercent 'reflect %
 						YlimDisplayUnits.Visible = True
 						YlimDisplayUnits.Text = "Reflect %"
 						If (YLimRawUnits.Checked) Then

@@ -31,7 +31,7 @@ Partial Friend Class OptionWind
     ''' the second 0 to 29. The first dimension lines up with the two entries of O_Limit. Resizing
     ''' one without the other lets an index valid in one overrun the other.
     ''' </summary>
-    Dim LimEnState(1, 29) As Boolean
+    Dim LimEnState(GlobalConst.NumLimitLines, GlobalConst.NumLimitPoints) As Boolean
     Dim ScaleB As Integer = 0
     Dim LimitIndex As Integer = 0
     Dim LimitPage As Integer = 0
@@ -39,12 +39,12 @@ Partial Friend Class OptionWind
     ''' Exactly two entries, indices 0 and 1, each built with 29 and created fresh for every form
     ''' instance. They are never shared between dialogs.
     ''' </summary>
-    Dim O_Limit() As LimitDef = {New LimitDef(29), New LimitDef(29)}
+    Dim O_Limit() As LimitDef = {New LimitDef(GlobalConst.NumLimitPoints), New LimitDef(GlobalConst.NumLimitPoints)}
     ''' <summary>
     ''' Holds 101 entries, indices 0 to 100. Only the array is allocated here; no LimitDef is
     ''' constructed for any slot.
     ''' </summary>
-    Dim LimitMask(100) As LimitDef
+    Dim LimitMask(GlobalConst.NumLimitMasks) As LimitDef
 
     ''' <summary>
     ''' Declared without bounds, so it is Nothing until an array is assigned. Any read or Length
