@@ -216,7 +216,7 @@ Class ActiveSyncDialog
     Friend Function TransferOneFromSH(ByVal SH_Path As String, ByVal PC_Path As String, ByVal Filename As String, Optional ByVal Auto_Over As Boolean = False) As Integer
         Dim FullPath_SH As String = SH_Path & "\" & Filename
         Dim FullPath_PC As String = PC_Path & "\" & Filename
-        Dim Overwrite_Const As MsgBoxResult = MsgBoxResult.No
+        Dim Answer As MsgBoxResult = MsgBoxResult.No
 
         Try
             ' CreateDirectory also creates any missing parent folders, which the date subfolders
@@ -226,9 +226,9 @@ Class ActiveSyncDialog
             End If
             If My.Computer.FileSystem.FileExists(FullPath_PC) Then
                 If Not Auto_Over Then
-                    Overwrite_Const = MsgBox("File " & Filename & " already exists." & ControlChars.NewLine & "Overwrite existing file?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo)
+                    Answer = MsgBox("File " & Filename & " already exists." & ControlChars.NewLine & "Overwrite existing file?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo)
                 End If
-                If Auto_Over Or Overwrite_Const = MsgBoxResult.Yes Then
+                If Auto_Over Or Answer = MsgBoxResult.Yes Then
                     ' Argument order is PC path first, then device path.
                     MyRapi.CopyFileFromDevice(FullPath_PC, FullPath_SH, True)
                     TransferOneFromSH = 1
@@ -252,14 +252,14 @@ Class ActiveSyncDialog
     Friend Sub TransferOneToSH(ByVal SH_Path As String, ByVal PCfullPath As String, Optional ByVal AutoOver As Integer = 0)
         Dim Filename As String = System.IO.Path.GetFileName(PCfullPath)
         Dim FullPath_SH As String = System.IO.Path.Combine(SH_Path, Filename)
-        Dim Overwrite_Const As MsgBoxResult = MsgBoxResult.No
+        Dim Answer As MsgBoxResult = MsgBoxResult.No
 
         Try
             If PathExists(FullPath_SH) = True Then
                 Select Case AutoOver
                     Case 0
-                        Overwrite_Const = MsgBox("File " & Filename & " already exists." & ControlChars.NewLine & "Overwrite existing file?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo)
-                        If Overwrite_Const = MsgBoxResult.Yes Then
+                        Answer = MsgBox("File " & Filename & " already exists." & ControlChars.NewLine & "Overwrite existing file?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo)
+                        If Answer = MsgBoxResult.Yes Then
                             MyRapi.CopyFileToDevice(PCfullPath, FullPath_SH, True)
                         End If
                     Case 1 ''Force overwrite without asking

@@ -2812,21 +2812,21 @@ Friend Class GraphWind
 
     End Sub
 
-    Private Sub ListDragSource_GiveFeedback(ByVal sender As System.Object, ByVal e As System.Windows.Forms.GiveFeedbackEventArgs) Handles Me.GiveFeedback
+    Private Sub GraphWind_GiveFeedback(ByVal sender As System.Object, ByVal e As System.Windows.Forms.GiveFeedbackEventArgs) Handles Me.GiveFeedback
         ' Keeps the cursors set in DragEnter instead of the system drag cursors.
         e.UseDefaultCursors = False
     End Sub
 
-    Private Sub ListDragSource_QueryContinueDrag(ByVal sender As System.Object, ByVal e As System.Windows.Forms.QueryContinueDragEventArgs) Handles Me.QueryContinueDrag
-        Dim StackForm As Form
+    Private Sub GraphWind_QueryContinueDrag(ByVal sender As System.Object, ByVal e As System.Windows.Forms.QueryContinueDragEventArgs) Handles Me.QueryContinueDrag
+        Dim MainWindow As Form
         Dim ClickPt As Point
 
-        StackForm = Me.MdiParent
+        MainWindow = Me.MdiParent
         ClickPt = MousePosition
 
         ' Dragging outside the main window cancels the drag. MousePosition and the parent's bounds
         ' are both screen coordinates.
-        If ClickPt.X < StackForm.Left OrElse ClickPt.X > StackForm.Right OrElse ClickPt.Y < StackForm.Top OrElse ClickPt.Y > StackForm.Bottom Then
+        If ClickPt.X < MainWindow.Left OrElse ClickPt.X > MainWindow.Right OrElse ClickPt.Y < MainWindow.Top OrElse ClickPt.Y > MainWindow.Bottom Then
             e.Action = DragAction.Cancel
         End If
 

@@ -80,7 +80,7 @@ Class SHtoPC
     ''' Copy the control states into the settings so they match the form even if the user changes
     ''' nothing. SubDirEnum.None matches SubDirRadio1, which the designer checks.
     ''' </summary>
-    Private Sub SigHawkToPCDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SHtoPC_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SHtoPC_Settings.MemoryCount = 0
         SHtoPC_Settings.ExternalCount = 0
         SHtoPC_Settings.DisplayInPCTool = DisplayTracesCheckBox.Checked
