@@ -121,23 +121,23 @@ Class DTF_Transform
     Private Sub ChirpZTransform(ByVal L_Start As Double, ByVal L_StepSize As Double, ByVal L_Numpoints_1Rel As Integer)
         Dim VConj() As Complex
         Dim loopcntr As Integer
-        Dim cnt1 As Double
-        Dim cnt1index As Integer, cnt2 As Double, cnt3 As Double
+        Dim Scale As Double
+        Dim K As Integer, StartAngle As Double, ChirpStep As Double
         Dim TmpComplex As DTF_Transform.Complex 'single complex number for calculation
-        cnt1 = 1 / (L_Numpoints_1Rel - 1)
-        cnt2 = (L_Start * 2 * Math.PI)
-        cnt3 = L_StepSize * Math.PI / (L_Numpoints_1Rel - 1)
+        Scale = 1 / (L_Numpoints_1Rel - 1)
+        StartAngle = (L_Start * 2 * Math.PI)
+        ChirpStep = L_StepSize * Math.PI / (L_Numpoints_1Rel - 1)
         ReDim VConj(L_Numpoints_1Rel)
         For loopcntr = 1 To L_Numpoints_1Rel
-            cnt1index = loopcntr - 1
-            TmpComplex.Real = Math.Cos((cnt2 * cnt1index) + (cnt3 * (cnt1index ^ 2)))
-            TmpComplex.Imag = -Math.Sin((cnt2 * cnt1index) + (cnt3 * (cnt1index ^ 2)))
+            K = loopcntr - 1
+            TmpComplex.Real = Math.Cos((StartAngle * K) + (ChirpStep * (K ^ 2)))
+            TmpComplex.Imag = -Math.Sin((StartAngle * K) + (ChirpStep * (K ^ 2)))
             ' Conjugating the input here and the output at the end reverses the direction of the
             ' transform.
             Warray(loopcntr) = CplxConjugate(Warray(loopcntr))
             Warray(loopcntr) = CplxMultiply(Warray(loopcntr), TmpComplex)
-            Varray(loopcntr).Real = Math.Cos(cnt3 * (cnt1index ^ 2))
-            Varray(loopcntr).Imag = Math.Sin(cnt3 * (cnt1index ^ 2))
+            Varray(loopcntr).Real = Math.Cos(ChirpStep * (K ^ 2))
+            Varray(loopcntr).Imag = Math.Sin(ChirpStep * (K ^ 2))
             ' VConj is kept before the FFT below overwrites Varray in place. It is used for the
             ' final chirp multiply.
             VConj(loopcntr) = CplxConjugate(Varray(loopcntr))
@@ -150,9 +150,9 @@ Class DTF_Transform
         ' convolution also sees negative lags. This must run after the zero fill above, which
         ' would otherwise erase it.
         For loopcntr = 2 To L_Numpoints_1Rel
-            cnt1index = FFTMaxPoints + 2 - loopcntr
-            Varray(cnt1index).Real = Varray(loopcntr).Real
-            Varray(cnt1index).Imag = Varray(loopcntr).Imag
+            K = FFTMaxPoints + 2 - loopcntr
+            Varray(K).Real = Varray(loopcntr).Real
+            Varray(K).Imag = Varray(loopcntr).Imag
         Next
         FFT(Varray, FFTMaxPoints, -1) : FFT(Warray, FFTMaxPoints, -1)
         For loopcntr = 1 To FFTMaxPoints
@@ -160,11 +160,11 @@ Class DTF_Transform
         Next
         FFT(Warray, FFTMaxPoints, 1)
         'divide output by NumPoints, post FFT; this truncates to the first NumPoints from FFTMaxPoints
-        cnt1 = 1 / L_Numpoints_1Rel
+        Scale = 1 / L_Numpoints_1Rel
         For loopcntr = 1 To L_Numpoints_1Rel
             Warray(loopcntr) = CplxMultiply(Warray(loopcntr), VConj(loopcntr))
-            Warray(loopcntr).Real *= cnt1
-            Warray(loopcntr).Imag *= cnt1
+            Warray(loopcntr).Real *= Scale
+            Warray(loopcntr).Imag *= Scale
             Warray(loopcntr) = CplxConjugate(Warray(loopcntr))
         Next
     End Sub
@@ -172,37 +172,37 @@ Class DTF_Transform
                 ByVal FFT_NumPoints_1rel As Integer, _
                 ByVal Direction As Integer)
         Dim loopcntr As Integer
-        Dim cnt1 As Double
-        Dim cnt2, cnt3, cnt4 As Integer
+        Dim Angle As Double
+        Dim Partner, Span, Stride As Integer
         Dim Twiddle, TwiddleStep As Complex
-        Dim HalfSpan As Integer
+        Dim Offset As Integer
         Dim DIVFactor As Double
 
         ' Bit-reversal reorder, one-based. The point count must be a power of two.
-        cnt2 = 1
+        Partner = 1
         For loopcntr = 1 To FFT_NumPoints_1rel
-            If cnt2 > loopcntr Then CplxSwap(Data(cnt2), Data(loopcntr))
-            HalfSpan = CInt(Math.Floor(FFT_NumPoints_1rel / 2))
-            Do While HalfSpan >= 2 AndAlso cnt2 > HalfSpan
-                cnt2 -= HalfSpan : HalfSpan = CInt(Math.Floor(HalfSpan / 2))
+            If Partner > loopcntr Then CplxSwap(Data(Partner), Data(loopcntr))
+            Offset = CInt(Math.Floor(FFT_NumPoints_1rel / 2))
+            Do While Offset >= 2 AndAlso Partner > Offset
+                Partner -= Offset : Offset = CInt(Math.Floor(Offset / 2))
             Loop
-            cnt2 += HalfSpan
+            Partner += Offset
         Next
-        cnt3 = 1
-        Do While cnt3 < FFT_NumPoints_1rel
-            cnt4 = cnt3 * 2
+        Span = 1
+        Do While Span < FFT_NumPoints_1rel
+            Stride = Span * 2
             ' Direction -1 gives a negative twiddle angle.
-            cnt1 = Math.PI / (Direction * cnt3)
-            TwiddleStep.Real = Math.Cos(cnt1) : TwiddleStep.Imag = Math.Sin(cnt1)
+            Angle = Math.PI / (Direction * Span)
+            TwiddleStep.Real = Math.Cos(Angle) : TwiddleStep.Imag = Math.Sin(Angle)
             Twiddle.Real = 1 : Twiddle.Imag = 0
-            For HalfSpan = 1 To cnt3
-                For loopcntr = HalfSpan To FFT_NumPoints_1rel Step cnt4
-                    cnt2 = (loopcntr + cnt3)
-                    Butterfly(Data(loopcntr), Data(cnt2), Twiddle)
+            For Offset = 1 To Span
+                For loopcntr = Offset To FFT_NumPoints_1rel Step Stride
+                    Partner = (loopcntr + Span)
+                    Butterfly(Data(loopcntr), Data(Partner), Twiddle)
                 Next
                 Twiddle = CplxMultiply(Twiddle, TwiddleStep)
             Next
-            cnt3 = cnt4
+            Span = Stride
         Loop
         ' Only the inverse transform (Direction 1) divides by the size.
         If Direction = -1 Then
