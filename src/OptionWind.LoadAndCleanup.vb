@@ -160,7 +160,7 @@ Partial Friend Class OptionWind
 
             ' Marker controls are found by name, so FreqBoxM1 to FreqBoxM6 and the other names
             ' must exist. A missing name returns Nothing and fails at the .Text or cast.
-            For MarkerNum = 0 To 5
+            For MarkerNum = 0 To GlobalConst.EndMarker
                 MarkerGroupBox.Controls.Item("FreqBoxM" & MarkerNum + 1).Text = .MFreq(MarkerNum).ToString("G")
                 CType(MarkerGroupBox.Controls.Item("TypeBoxM" & MarkerNum + 1), ComboBox).SelectedIndex = .MType(MarkerNum)
                 CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & MarkerNum + 1), ComboBox).SelectedIndex = .MDelta(MarkerNum)

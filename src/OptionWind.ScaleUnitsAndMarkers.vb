@@ -174,35 +174,35 @@ Partial Friend Class OptionWind
 	End Sub
 
 	Private Sub SetDisplayedLimitPoints()
-		Dim LineNum As Integer
+		Dim Row As Integer
 		Dim i, Lower, Upper As Integer
 		' Page 2 gives points 10 to 14. These show in rows 1 to 5 and are labelled 11 to 15. Row
 		' controls are looked up by name, so they must be named with suffixes 1 to 5.
 		Lower = WhatIndex(LimitPage, 0)
 		Upper = WhatIndex(LimitPage, 4)
 		For i = Lower To Upper
-			LineNum = i + 1 - Lower
-			LimitPointGroupBox.Controls.Item("LabelL" & LineNum).Text = CStr(i + 1)
+			Row = i + 1 - Lower
+			LimitPointGroupBox.Controls.Item("LabelL" & Row).Text = CStr(i + 1)
 			If (O_Limit(LimitIndex).X(i) < -20999) Then
-				LimitPointGroupBox.Controls.Item("LimX" & LineNum).Text = ""
+				LimitPointGroupBox.Controls.Item("LimX" & Row).Text = ""
 				' Writing the display also clears the enable state of any empty point.
 				LimEnState(LimitIndex, i) = False
 			Else
-				LimitPointGroupBox.Controls.Item("LimX" & LineNum).Text = O_Limit(LimitIndex).X(i).ToString("G")
+				LimitPointGroupBox.Controls.Item("LimX" & Row).Text = O_Limit(LimitIndex).X(i).ToString("G")
 			End If
 			If (O_Limit(LimitIndex).Y(i) < -998) Then
-				LimitPointGroupBox.Controls.Item("LimY" & LineNum).Text = ""
+				LimitPointGroupBox.Controls.Item("LimY" & Row).Text = ""
 				LimEnState(LimitIndex, i) = False
 			Else
 				If (YLimRawUnits.Checked) Then
-					LimitPointGroupBox.Controls.Item("LimY" & LineNum).Text = O_Limit(LimitIndex).Y(i).ToString("G")
+					LimitPointGroupBox.Controls.Item("LimY" & Row).Text = O_Limit(LimitIndex).Y(i).ToString("G")
 				Else
 					' Stored Y is in RawDataUnits and is converted only for display.
-					LimitPointGroupBox.Controls.Item("LimY" & LineNum).Text = U1toU2(O_Limit(LimitIndex).Y(i), O_Options.RawDataUnits, O_Options.Units, 0, 0).ToString("G")
+					LimitPointGroupBox.Controls.Item("LimY" & Row).Text = U1toU2(O_Limit(LimitIndex).Y(i), O_Options.RawDataUnits, O_Options.Units, 0, 0).ToString("G")
 				End If
 			End If
-			CType(LimitPointGroupBox.Controls.Item("LimEN" & LineNum), CheckBox).Checked = LimEnState(LimitIndex, i)
-			CType(LimitPointGroupBox.Controls.Item("Yrel_Box" & LineNum), CheckBox).Checked = O_Limit(LimitIndex).Yrel(i)
+			CType(LimitPointGroupBox.Controls.Item("LimEN" & Row), CheckBox).Checked = LimEnState(LimitIndex, i)
+			CType(LimitPointGroupBox.Controls.Item("Yrel_Box" & Row), CheckBox).Checked = O_Limit(LimitIndex).Yrel(i)
 		Next i
 	End Sub
 	Private Function WhatIndex(ByVal Page As Integer, ByVal Line As Integer) As Integer
@@ -685,7 +685,7 @@ Partial Friend Class OptionWind
 			DeltaBox.SelectedIndex = 0
 			O_Options.MDelta(MarkerNum - 1) = 0
 			' OtherMarker runs over all six delta lists, DeltaBoxM1 to DeltaBoxM6.
-			For OtherMarker = 0 To 5
+			For OtherMarker = 0 To GlobalConst.EndMarker
 				DeltaBox = CType(MarkerGroupBox.Controls.Item("DeltaBoxM" & OtherMarker + 1), ComboBox)
 				If DeltaBox.SelectedIndex = MarkerNum Then
 					DeltaBox.SelectedIndex = 0
